@@ -1,0 +1,64 @@
+Imports System.Net
+Imports System.Web.Script.Serialization
+Public Class SkyApiFunctions
+    Private Const PROGRAM_NAME As String = "Excelerator"
+    Private Const BASE_URL As String = "http://credentials.example/api"
+
+    Public Class Credentials
+        Public Property HTTPS As Boolean = False
+        Public Property Host As String = ""
+        Public Property ConfigGroup As String = ""
+        Public Property Username As String = ""
+        Public Property Password As String = ""
+        Public Property Config As String = ""
+
+        Public Overrides Function ToString() As String
+            Return "http" & IIf(HTTPS, "s", "") & "://" & Host & "/IDORequestService/RequestService.aspx" & IIf(String.IsNullOrEmpty(ConfigGroup), "", "?ConfigGroup=" & ConfigGroup)
+        End Function
+    End Class
+
+    Public Shared Async Function GetDemoUserCredentials() As Task(Of Credentials)
+        Return Await GetDemoCredentials(BASE_URL & "/Credentials/Demo")
+    End Function
+
+    Public Shared Async Function GetDemoAdminCredentials() As Task(Of Credentials)
+        Return Await GetDemoCredentials(BASE_URL & "/Credentials/Admin")
+    End Function
+
+
+    Private Shared Async Function GetDemoCredentials(url As String) As Task(Of Credentials)
+        Dim rVal As New Credentials
+        Try
+            Dim strHash As String = ""
+            Dim toEncrypt As Byte()
+            Dim md5Obj As New System.Security.Cryptography.MD5CryptoServiceProvider()
+            toEncrypt = New System.Text.UnicodeEncoding(False, True).GetBytes(PROGRAM_NAME)
+            toEncrypt = md5Obj.ComputeHash(toEncrypt)
+            For Each ab As Byte In toEncrypt
+                strHash += ab.ToString("x2")
+            Next
+
+            Dim request As HttpWebRequest = HttpWebRequest.Create(url)
+            request.ContentType = "application/json"
+            request.Method = "GET"
+            request.Timeout = Integer.MaxValue
+            request.ReadWriteTimeout = Integer.MaxValue
+            request.ContinueTimeout = Integer.MaxValue
+            request.Headers.Add("Authorization", ("Basic " & Convert.ToBase64String(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(PROGRAM_NAME & ":" & strHash))))
+            Using response As HttpWebResponse = Await request.GetResponseAsync
+                If response.StatusCode = HttpStatusCode.OK Then
+                    Using sr = New System.IO.StreamReader(response.GetResponseStream())
+                        Dim txt As String = sr.ReadToEnd
+                        Dim serializer As New JavaScriptSerializer()
+                        rVal = serializer.Deserialize(Of Credentials)(txt)
+                    End Using
+                End If
+            End Using
+        Catch
+            rVal = New Credentials
+        End Try
+        Return rVal
+    End Function
+
+
+End Class
