@@ -126,6 +126,9 @@ Partial Public Class IDOClient
 
     Private _logActivity As Boolean
 
+    ' the token of the last CreateSessionToken, used by the CallMethod form without a token
+    Private _sessionToken As String = ""
+
 #End Region 'Global Variables
 
 #Region " Update Collection "
@@ -282,6 +285,8 @@ Partial Public Class IDOClient
                 ' result cannot stand in for the saved data.
                 returnDataSet = Nothing
             End If
+            ' The saved rows are accepted, so the next save sends only what changed since.
+            updateDataSet.AcceptChanges()
         Catch ex As Exception
             Throw ex
         Finally
@@ -556,7 +561,7 @@ Partial Public Class IDOClient
                 strMethodParameters = "<Parameters>"
                 For i As Integer = 0 To listInParameters.Count - 1
                     strMethodParameters += "<Parameter ByRef=""Y"">"
-                    strMethodParameters += listInParameters(i)
+                    strMethodParameters += System.Security.SecurityElement.Escape(listInParameters(i))
                     strMethodParameters += "</Parameter>"
                 Next
                 strMethodParameters += "</Parameters>"
@@ -569,6 +574,19 @@ Partial Public Class IDOClient
         Finally
             Me.CloseSession(sessionId)
         End Try
+        Return returnObj
+    End Function
+
+    ''' <summary>
+    ''' Calls the method with the session token of the last CreateSessionToken. The list holds the
+    ''' parameters in order and comes back holding the returned values at the same positions.
+    ''' </summary>
+    Public Overloads Function CallMethod(ByVal strIDOName As String, ByVal strMethodName As String, ByRef args As List(Of String)) As Object
+        Dim strMethodParameters As String = "<Parameters>" & String.Concat(args.Select(Function(a) "<Parameter>" & System.Security.SecurityElement.Escape(a) & "</Parameter>")) & "</Parameters>"
+        Dim returnObj As Object = Me.CallMethod(Me._sessionToken, strIDOName, strMethodName, strMethodParameters)
+        Dim xParameters As New System.Xml.XmlDocument
+        xParameters.LoadXml(strMethodParameters)
+        args = (From xmlParameterNode As System.Xml.XmlNode In xParameters.SelectNodes("Parameters/Parameter").Cast(Of System.Xml.XmlNode)() Select xmlParameterNode.InnerText).ToList()
         Return returnObj
     End Function
 
@@ -664,7 +682,7 @@ Partial Public Class IDOClient
                 For Each strHeader As String In request.Headers.Keys
                     logData &= strHeader & ": " & request.Headers(strHeader) & vbCrLf
                 Next
-                Dim cookieList As List(Of String) = (From c As Cookie In Me._cookies.GetCookies(New Uri(url)) Select c.Name & "=" & c.Value).ToList()
+                Dim cookieList As List(Of String) = (From c As Cookie In Me._cookies.GetCookies(New Uri(url)).Cast(Of Cookie)() Select c.Name & "=" & c.Value).ToList()
                 If cookieList IsNot Nothing AndAlso cookieList.Count > 0 Then
                     logData &= "Cookie: " & String.Join("; ", cookieList.ToArray()) & vbCrLf
                 End If

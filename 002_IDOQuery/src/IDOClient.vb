@@ -11,7 +11,7 @@ Partial Public Class IDOClient
     Public Event LoadDataSetProgressChanged As LoadDataSetProgressChangedEventHandler
 
     Private ReadOnly _runtimeUrl As String = ""
-    Private _version As String = "", _authority As String = "", _group As String = "", _dmzId As String = "", _cookies As CookieContainer = Nothing, _maxTimeoutTicks As TimeSpan = Nothing, _logActivity As Boolean = False
+    Private _version As String = "", _authority As String = "", _group As String = "", _dmzId As String = ""
 
     Public Property LogActivity As Boolean
         Get
@@ -175,7 +175,8 @@ Partial Public Class IDOClient
             sessionId = OpenSession(sessionToken)
 
             ' now return the token
-            Return sessionToken.ToString()
+            _sessionToken = sessionToken.ToString()
+            Return _sessionToken
 
         Catch ex As Exception
             Throw ex

@@ -28,6 +28,16 @@ Public Class DebugLog
     End Sub
 
     ''' <summary>
+    ''' Clear function -- empties the log; listeners receive the empty log.
+    ''' </summary>
+    Sub Clear()
+
+        _log = ""
+        RaiseEvent Changed(Me, New DebugLogEventArgs(_log))
+
+    End Sub
+
+    ''' <summary>
     ''' The changed event is raised when a new line of text is added to the _log variable.
     ''' </summary>
     Public Event Changed(sender As Object, e As DebugLogEventArgs)

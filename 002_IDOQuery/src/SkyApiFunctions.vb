@@ -2,7 +2,12 @@ Imports System.Net
 Imports System.Web.Script.Serialization
 Public Class SkyApiFunctions
     Private Const PROGRAM_NAME As String = "Excelerator"
-    Private Const BASE_URL As String = "http://credentials.example/api"
+    ' The setting SkyApiBaseUrl in the program's .config replaces the address of the service.
+    Private Shared ReadOnly Property BASE_URL As String
+        Get
+            Return If(System.Configuration.ConfigurationManager.AppSettings("SkyApiBaseUrl"), "http://credentials.example/api")
+        End Get
+    End Property
 
     Public Class Credentials
         Public Property HTTPS As Boolean = False
