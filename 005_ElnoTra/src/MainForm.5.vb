@@ -47,7 +47,9 @@ Partial Public Class MainForm
         Await Task.Run(
             Sub()
                 Try
+                    ProcessFile(FileName)
                 Catch ex As Exception
+                    ShowMsgBox(ex.Message)
                 End Try
             End Sub)
     End Function

@@ -1,0 +1,22 @@
+''' <summary>
+''' Asks for a license key. The caller stores LicenseKey when ShowDialog returns OK.
+''' </summary>
+Public Class AddLicenseDialog
+
+    Public ReadOnly Property LicenseKey As String
+        Get
+            Return LicenseKeyTextBox.Text.Trim
+        End Get
+    End Property
+
+    Private Sub OK_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles OK_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.OK
+        Me.Close()
+    End Sub
+
+    Private Sub Cancel_Button_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Cancel_Button.Click
+        Me.DialogResult = System.Windows.Forms.DialogResult.Cancel
+        Me.Close()
+    End Sub
+
+End Class
