@@ -97,11 +97,12 @@ namespace IDOWebSvcTestUtility
 
 		private void ctlOKButton_Click(object sender, System.EventArgs e)
 		{
-			// OK is the button's DialogResult, so without this check the dialog would close with
-			// no selection and the caller would index the items with -1.
+			// OK is the button's DialogResult, so with no selection it is reset to None: the dialog
+			// stays open and the caller never indexes the items with -1.
 			if(ctlConfigListBox.SelectedIndex < 0)
 			{
 				MessageBox.Show(this, "No configuration selected");
+				DialogResult = DialogResult.None;
 				return;
 			}
 			DialogResult = DialogResult.OK;

@@ -130,6 +130,7 @@ namespace IDOWebSvcTestUtility
 			// 
 			this.RunMethodMenuItem.Index = 3;
 			resources.ApplyResources(this.RunMethodMenuItem, "RunMethodMenuItem");
+			this.RunMethodMenuItem.Click += new System.EventHandler(this.RunMethodMenuItem_Click);
 			// 
 			// menuItem6
 			// 
@@ -155,6 +156,7 @@ namespace IDOWebSvcTestUtility
 			// 
 			this.CloseAllMenuItem.Index = 0;
 			resources.ApplyResources(this.CloseAllMenuItem, "CloseAllMenuItem");
+			this.CloseAllMenuItem.Click += new System.EventHandler(this.CloseAllMenuItem_Click);
 			// 
 			// AboutMenuItem
 			// 
@@ -314,6 +316,49 @@ namespace IDOWebSvcTestUtility
 			if (viewer != null)
 			{
                 viewer.Save(this.sessionToken);
+			}
+		}
+
+		private void CloseAllMenuItem_Click(object sender, System.EventArgs e)
+		{
+			// closes every child window, whatever its kind
+			foreach (Form child in this.MdiChildren)
+			{
+				child.Close ();
+			}
+		}
+
+		/// <summary>
+		/// Asks for the IDO, the method and its parameters (XML: Parameters holding Parameter
+		/// elements), calls the method and shows its result and the returned parameters. An empty
+		/// IDO or method name cancels.
+		/// </summary>
+		private void RunMethodMenuItem_Click(object sender, System.EventArgs e)
+		{
+			string strIdoName = Microsoft.VisualBasic.Interaction.InputBox("IDO name:", "Run Method", QueryParms.m_strIdoName, -1, -1);
+			if (strIdoName.Length == 0)
+				return;
+			string strMethodName = Microsoft.VisualBasic.Interaction.InputBox("Method name:", "Run Method", "", -1, -1);
+			if (strMethodName.Length == 0)
+				return;
+			string strMethodParameters = Microsoft.VisualBasic.Interaction.InputBox("Parameters:", "Run Method", "<Parameters></Parameters>", -1, -1);
+
+			Mongoose.WinStudio.Util.WaitCursor wait = new Mongoose.WinStudio.Util.WaitCursor(this);
+			try
+			{
+				IDOWebService.IDOWebService wsIdo = new IDOWebSvcTestUtility.IDOWebService.IDOWebService();
+				wsIdo.Url = m_strWebServiceUrl;
+				object objResult = wsIdo.CallMethod(sessionToken, strIdoName, strMethodName, ref strMethodParameters);
+				wait.Restore();
+				MessageBox.Show(this, "Result: " + objResult + Environment.NewLine + "Parameters: " + strMethodParameters, "Run Method", MessageBoxButtons.OK, MessageBoxIcon.Information);
+			}
+			catch(Exception exCall)
+			{
+				MessageBox.Show(this, exCall.Message, exCall.Source, MessageBoxButtons.OK, MessageBoxIcon.Error);
+			}
+			finally
+			{
+				wait.Restore();
 			}
 		}
 	}
