@@ -1,5 +1,5 @@
-' Stand-in for GemBox.Spreadsheet's PDF output: writes each sheet as a plain table of its cell
-' text (as Excel formats it) with PDFsharp, in column bands that fit the page.
+' Stand-in for GemBox.Spreadsheet on NPOI: its PDF output, which writes each sheet as a plain
+' table of its cell text (as Excel formats it) with PDFsharp, in column bands that fit the page.
 Imports NPOI.SS.UserModel
 Imports PdfSharp.Drawing
 Imports PdfSharp.Fonts
