@@ -154,6 +154,7 @@ Module IDOData
             result.Rows.Add(result.Columns.Cast(Of DataColumn)().Select(Function(c) source(c.ColumnName)).ToArray())
         Next
         more = last < view.Count
+        result.AcceptChanges()
         Return result
     End Function
 

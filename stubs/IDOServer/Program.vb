@@ -116,8 +116,8 @@ Module Program
 
     Private Function CurrencyRates(fromCode As String, toCode As String) As String
         Dim rates = From r As DataRow In Data.Tables("CurrencyRates").Rows
-                    Where (fromCode Is Nothing OrElse String.Equals(CStr(r("FromCurrCode")), fromCode, StringComparison.OrdinalIgnoreCase)) AndAlso
-                          (toCode Is Nothing OrElse String.Equals(CStr(r("ToCurrCode")), toCode, StringComparison.OrdinalIgnoreCase))
+                    Where (String.IsNullOrEmpty(fromCode) OrElse String.Equals(CStr(r("FromCurrCode")), fromCode, StringComparison.OrdinalIgnoreCase)) AndAlso
+                          (String.IsNullOrEmpty(toCode) OrElse String.Equals(CStr(r("ToCurrCode")), toCode, StringComparison.OrdinalIgnoreCase))
                     Select New Dictionary(Of String, Object) From {
                         {"FromCurrCode", r("FromCurrCode")}, {"ToCurrCode", r("ToCurrCode")}, {"BuyRate", r("BuyRate")}, {"SellRate", r("SellRate")},
                         {"EffDate", CDate(r("EffDate")).ToString("s", CultureInfo.InvariantCulture)}, {"UserCode", r("UserCode")}}
