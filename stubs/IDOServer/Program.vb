@@ -30,14 +30,15 @@ Module Program
     Private Sub Handle(ctx As HttpListenerContext)
         Dim req As HttpListenerRequest = ctx.Request
         Dim status As Integer = 200, contentType As String = "text/xml; charset=utf-8", text As String = ""
-        Dim body As Byte()
-        Using ms As New MemoryStream()
-            req.InputStream.CopyTo(ms)
-            body = ms.ToArray()
-        End Using
         Dim lowerPath As String = req.Url.AbsolutePath.ToLowerInvariant()
 
         Try
+            ' The body is read in full first, so a refusal never cuts an upload short.
+            Dim body As Byte()
+            Using ms As New MemoryStream()
+                req.InputStream.CopyTo(ms)
+                body = ms.ToArray()
+            End Using
             ' One request at a time works on the data.
             SyncLock Data
                 If lowerPath.EndsWith("/idorequestservice/configserver.aspx") OrElse lowerPath.EndsWith("/idorequestservice/requestservice.aspx") Then
