@@ -142,6 +142,7 @@ Namespace Microsoft.Office.Interop.Excel
             Using w As Xml.XmlWriter = Xml.XmlWriter.Create(path, settings)
                 w.WriteProcessingInstruction("mso-application", "progid=""Excel.Sheet""")
                 w.WriteStartElement("Workbook", ss)
+                w.WriteAttributeString("xmlns", "ss", Nothing, ss)
                 For Each sheet As Worksheet In Worksheets
                     w.WriteStartElement("Worksheet", ss)
                     w.WriteAttributeString("Name", ss, sheet.Name)
@@ -398,9 +399,10 @@ Namespace Microsoft.Office.Interop.Excel
                 Return v
             End Get
             Set(value As Object)
-                Dim target As Range = If(Worksheet.Merged.FirstOrDefault(Function(m) m.Covers(Me)), Me)
-                For r As Integer = target.Row To If(target Is Me, LastRow, target.Row)
-                    For c As Integer = target.Column To If(target Is Me, LastColumn, target.Column)
+                Dim merged As Range = Worksheet.Merged.FirstOrDefault(Function(m) m.Covers(Me))
+                Dim target As Range = If(merged Is Nothing, Me, New Range(Worksheet, merged.Row, merged.Column, merged.Row, merged.Column))
+                For r As Integer = target.Row To target.LastRow
+                    For c As Integer = target.Column To target.LastColumn
                         If value Is Nothing OrElse TypeOf value Is DBNull Then
                             Worksheet.Values.Remove(Tuple.Create(r, c))
                         Else
