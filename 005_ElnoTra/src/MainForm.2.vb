@@ -157,8 +157,10 @@ Partial Public Class MainForm
                         Else
                             ' Only non-empty cells are parsed, so blank settings keep the
                             ' defaults declared above. StartRowColNum and EndRowColNum are
-                            ' recorded only when their cell holds a value, and FILTERSELECT
+                            ' recorded from the header, blank cell or not, and FILTERSELECT
                             ' later writes its row range back into those columns.
+                            If wsConfig.Cells(startConfigRow - 1, i).Value.ToString.Trim.ToLower = CI_STARTROW Then StartRowColNum = i
+                            If wsConfig.Cells(startConfigRow - 1, i).Value.ToString.Trim.ToLower = CI_ENDROW Then EndRowColNum = i
                             If IsNothing(wsConfig.Cells(iRow, i).Value) = False AndAlso wsConfig.Cells(iRow, i).Value.ToString <> "" Then
                                 Select Case wsConfig.Cells(startConfigRow - 1, i).Value.ToString.Trim.ToLower
                                     Case CI_ACTIVE : If wsConfig.Cells(iRow, i).Value.ToString.Trim.ToLower = "x" Then ActiveSheet = True
