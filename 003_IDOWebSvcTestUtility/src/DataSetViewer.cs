@@ -32,6 +32,9 @@ namespace IDOWebSvcTestUtility
 			// Required for Windows Form Designer support
 			//
 			InitializeComponent();
+			// Under Mono the grid needs a data source whenever it loses the focus, which happens as
+			// soon as the viewer is shown, before RefreshDataSet binds the loaded set.
+			ctlDataGrid.SetDataBinding(new DataSet(), "");
 		}
 
 		/// <summary>

@@ -58,6 +58,7 @@ namespace IDOWebSvcTestUtility.Tests
 		private DateTime m_since;
 		public readonly List<string> Seen = new List<string>();
 		public int Unexpected;
+		public Exception Failure;
 
 		public Dialogs(params Action<Form>[] steps)
 		{
@@ -81,13 +82,19 @@ namespace IDOWebSvcTestUtility.Tests
 			FieldInfo msg = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
 			Seen.Add(top.Text + ": " + (msg == null ? "" : msg.GetValue(top)));
 			Action<Form> step = m_steps.Count > 0 ? m_steps.Dequeue() : f => { Unexpected++; f.DialogResult = DialogResult.Cancel; };
-			// run outside the tick, so that a dialog the step opens gets answered too
-			top.BeginInvoke(step, top);
+			// run outside the tick, so that a dialog the step opens gets answered too; a failed
+			// step closes its dialog and fails the test on Dispose
+			top.BeginInvoke((Action)(() =>
+			{
+				try { step(top); }
+				catch (Exception ex) { if (Failure == null) Failure = ex; top.DialogResult = DialogResult.Cancel; }
+			}));
 		}
 
 		public void Dispose()
 		{
 			m_timer.Dispose();
+			if (Failure != null) throw new Exception("a dialog step failed; dialogs: " + string.Join(" | ", Seen), Failure);
 			Assert.Empty(m_steps);
 			Assert.Equal(0, Unexpected);
 		}
