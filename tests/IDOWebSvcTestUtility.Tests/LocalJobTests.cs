@@ -84,5 +84,21 @@ namespace IDOWebSvcTestUtility.Tests
 				Assert.StartsWith("Error: Invalid cap value", d.Seen.Single());
 			}
 		}
+
+		/// <summary>OK with no configuration selected leaves the picker open.</summary>
+		[Fact]
+		public void ConfigPickerRefusesOkWithoutASelection()
+		{
+			using (ConfigPickerDlg dlg = new ConfigPickerDlg())
+			{
+				dlg.Show();
+				dlg.DialogResult = DialogResult.OK;   // as the OK button sets it
+				Dialogs d;
+				using (d = new Dialogs(Dialogs.Ok))
+					Priv.Call(dlg, "ctlOKButton_Click");
+				Assert.Equal(DialogResult.None, dlg.DialogResult);
+				Assert.Equal(": No configuration selected", d.Seen.Single());
+			}
+		}
 	}
 }

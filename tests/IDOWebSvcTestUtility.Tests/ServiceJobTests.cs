@@ -71,7 +71,6 @@ namespace IDOWebSvcTestUtility.Tests
 		[Fact]
 		public void ConnectListsConfigurationsKeepsTheUrlAndShowsAWrongPasswordFault()
 		{
-			Registry.CurrentUser.DeleteSubKeyTree(RegKey, false);
 			using (MainForm main = new MainForm())
 			{
 				main.Show();
@@ -91,6 +90,7 @@ namespace IDOWebSvcTestUtility.Tests
 				Priv.Get<TextBox>(next, "ctlUserNameEdit").Text = "demo";
 				Priv.Get<TextBox>(next, "ctlPasswordEdit").Text = "wrong";
 				Priv.Get<TextBox>(next, "ctlConfigurationEdit").Text = "DEMO";
+				next.DialogResult = DialogResult.OK;   // as the OK button sets it
 				Dialogs d;
 				using (d = new Dialogs(Dialogs.Ok))
 					Priv.Call(next, "ctlOKButton_Click");
@@ -98,23 +98,9 @@ namespace IDOWebSvcTestUtility.Tests
 				Assert.Equal(DialogResult.None, next.DialogResult);
 				Assert.Contains("password", d.Seen.Single(), StringComparison.OrdinalIgnoreCase);
 			}
-			Registry.CurrentUser.DeleteSubKeyTree(RegKey, false);
-		}
-
-		/// <summary>OK with no configuration selected leaves the picker open.</summary>
-		[Fact]
-		public void ConfigPickerRefusesOkWithoutASelection()
-		{
-			using (ConfigPickerDlg dlg = new ConfigPickerDlg())
-			{
-				dlg.Show();
-				dlg.DialogResult = DialogResult.OK;   // as the OK button sets it
-				Dialogs d;
-				using (d = new Dialogs(Dialogs.Ok))
-					Priv.Call(dlg, "ctlOKButton_Click");
-				Assert.Equal(DialogResult.None, dlg.DialogResult);
-				Assert.Equal(": No configuration selected", d.Seen.Single());
-			}
+			// the server's port is new on each run, so only this address is taken out again
+			using (RegistryKey urls = Registry.CurrentUser.OpenSubKey(RegKey + @"\Urls", true))
+				urls.DeleteValue(m_server.Url);
 		}
 
 		/// <summary>The cap typed under Other limits the rows; the grid shows the loaded set.</summary>
