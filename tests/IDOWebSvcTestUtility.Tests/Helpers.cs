@@ -79,6 +79,7 @@ namespace IDOWebSvcTestUtility.Tests
 			}
 			m_last = top;
 			m_since = DateTime.Now;
+			// Mono's message box form keeps its message in msgbox_text
 			FieldInfo msg = top.GetType().GetField("msgbox_text", BindingFlags.NonPublic | BindingFlags.Instance);
 			Seen.Add(top.Text + ": " + (msg == null ? "" : msg.GetValue(top)));
 			Action<Form> step = m_steps.Count > 0 ? m_steps.Dequeue() : f => { Unexpected++; f.DialogResult = DialogResult.Cancel; };
