@@ -60,6 +60,7 @@ Public Class Book
     Private _row As Integer = 5
 
     Public Sub New(ByVal extension As String)
+        KeepUiThread()
         Directory.CreateDirectory(Folder)
         File = Path.Combine(Folder, "book" & extension)
         _wb = If(extension = ".xls", CType(New NPOI.HSSF.UserModel.HSSFWorkbook(), IWorkbook), New NPOI.XSSF.UserModel.XSSFWorkbook())
@@ -137,7 +138,34 @@ End Class
 ''' </summary>
 Public Module Ui
 
+    Private ReadOnly _keeper As Thread = StartKeeper()
+
+    ''' <summary>
+    ''' Mono's WinForms context posts every await continuation to the thread that made the first
+    ''' control of the process. That is this thread, which pumps messages as long as the tests run.
+    ''' </summary>
+    Private Function StartKeeper() As Thread
+        Dim ready As New ManualResetEvent(False)
+        Dim keeper As New Thread(
+            Sub()
+                Dim first As New Control()
+                first.CreateControl()
+                ready.Set()
+                Application.Run()
+            End Sub) With {.IsBackground = True}
+        keeper.SetApartmentState(ApartmentState.STA)
+        keeper.Start()
+        ready.WaitOne()
+        Return keeper
+    End Function
+
+    ''' <summary>Called before any form is made.</summary>
+    Public Sub KeepUiThread()
+        _keeper.Join(0)
+    End Sub
+
     Public Sub Play(ByVal run As Action, ParamArray steps As Func(Of Boolean)())
+        KeepUiThread()
         Dim failure As Exception = Nothing
         Dim thread As New Thread(
             Sub()
@@ -158,7 +186,7 @@ Public Module Ui
                             failure = ex
                         End Try
                         index = steps.Length
-                        Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault()
+                        Dim top As Form = Application.OpenForms.Cast(Of Form)().LastOrDefault(Function(f) f.Visible)
                         If top IsNot Nothing Then top.Close() Else timer.Stop()
                     End Sub
                 timer.Start()
@@ -170,9 +198,9 @@ Public Module Ui
         If failure IsNot Nothing Then Throw New Exception(failure.Message, failure)
     End Sub
 
-    ''' <summary>The open window of type F, or Nothing.</summary>
+    ''' <summary>The shown window of type F, or Nothing (forms of unattended runs are never shown).</summary>
     Public Function Window(Of F As Form)() As F
-        Return Application.OpenForms.OfType(Of F)().FirstOrDefault()
+        Return Application.OpenForms.OfType(Of F)().LastOrDefault(Function(w) w.Visible)
     End Function
 
     ''' <summary>Calls a private method of the form on its thread, as its event does.</summary>
