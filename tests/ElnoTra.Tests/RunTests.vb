@@ -14,14 +14,27 @@ Public Class RunTests
     End Sub
 
     <Fact>
-    Public Sub SelectFillsEachRowFromItsOwnFilter()
+    Public Sub SelectFillsEachRowFromItsOwnFilterAndSkipsABlankOne()
         Using book As New Book(".xlsx")
-            book.Row(_server.Url, "Items", "SELECT", "SLItems", "RecordCap", "1", "StartRow", "3", "EndRow", "4")
-            book.Sheet("Items", {"Item", "Description", "UnitCost", "Filter"}, New String() {}, {Nothing, Nothing, Nothing, "Item = 'A-300'"}, {Nothing, Nothing, Nothing, "Item = 'B-100'"})
+            book.Row(_server.Url, "Items", "SELECT", "SLItems", "RecordCap", "1", "StartRow", "3", "EndRow", "5")
+            book.Sheet("Items", {"Item", "Description", "UnitCost", "Filter"}, New String() {}, {Nothing, Nothing, Nothing, "Item = 'A-300'"}, New String() {}, {Nothing, Nothing, Nothing, "Item = 'B-100'"})
             book.RunUnattended()
             Assert.Equal("Gear housing", book.Cell("Items", 2, 1))
-            Assert.Equal("185", book.Cell("Items", 3, 2))
+            Assert.Equal("", book.Cell("Items", 3, 1))
+            Assert.Equal("185", book.Cell("Items", 4, 2))
+            Assert.Contains("Filter Column Row:4 is blank", book.Log("DEMO", "SLItems", "Stat"))
             Assert.Contains("B-100" & vbTab & "Pump assembly", book.Log("DEMO", "SLItems", "Stat"))
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub SelectStopsAfter20RowsWhileUnlicensed()
+        Using book As New Book(".xlsx")
+            book.Row(_server.Url, "Items", "SELECT", "SLItems", "RecordCap", "1", "StartRow", "3", "EndRow", "30")
+            book.Sheet("Items", {New String() {"Item", "Filter"}, New String() {}}.Concat(Enumerable.Repeat(New String() {Nothing, "Item = 'A-100'"}, 28)).ToArray())
+            book.RunUnattended()
+            Assert.Equal("A-100", book.Cell("Items", 21, 0))
+            Assert.Equal("", book.Cell("Items", 22, 0))
         End Using
     End Sub
 
