@@ -12,7 +12,7 @@ Module IDOData
 #Region " Data "
 
     ''' <summary>
-    ''' Loads the data file. Every collection gets a RowPointer (a new GUID per row) and the derived
+    ''' Loads the data file. Every collection gets a RowPointer (a new GUID per row), a RecordDate and the derived
     ''' _ItemId that identifies a row to updates and deletes, and its dates are moved in whole weeks
     ''' by the distance from the data file's DataDate to today, so the data stays recent.
     ''' </summary>
@@ -21,8 +21,10 @@ Module IDOData
         Dim days As Double = Math.Floor((Date.Today - CDate(Data.Tables("Configurations").Rows(0)("DataDate"))).TotalDays / 7) * 7
         For Each t As DataTable In Collections()
             t.Columns.Add("RowPointer", GetType(String))
+            t.Columns.Add("RecordDate", GetType(Date))
             For Each r As DataRow In t.Rows
                 r("RowPointer") = Guid.NewGuid().ToString().ToUpperInvariant()
+                r("RecordDate") = Data.Tables("Configurations").Rows(0)("DataDate")
                 For Each c As DataColumn In t.Columns
                     If c.DataType Is GetType(Date) AndAlso Not c.ReadOnly AndAlso Not r.IsNull(c) Then r(c) = CDate(r(c)).AddDays(days)
                 Next
@@ -183,6 +185,8 @@ Module IDOData
         For Each name As String In changed
             If t.Columns.Contains(name) AndAlso Not t.Columns(name).ReadOnly Then row(name) = ToValue(t.Columns(name), values(name))
         Next
+        ' RecordDate is stamped by the server on every insert and update.
+        row("RecordDate") = Date.Now
         If action = "Insert" Then t.Rows.Add(row)
         Return row
     End Function

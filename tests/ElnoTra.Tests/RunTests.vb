@@ -51,6 +51,8 @@ Public Class RunTests
             Assert.Equal(20, ws.LastRowNum)
             Assert.Equal("2", book.Cell("ConfigInfo", 5, 9))
             Assert.Equal("21", book.Cell("ConfigInfo", 5, 10))
+            ' LastModifiedTime gets the newest RecordDate of the records loaded.
+            Assert.Matches("^\d{4}-\d{2}-\d{2} \d{2}:\d{2}:\d{2}\.\d{3}$", book.Cell("ConfigInfo", 5, 12))
         End Using
     End Sub
 
