@@ -1,0 +1,106 @@
+Imports Excel = Microsoft.Office.Interop.Excel
+
+''' <summary>The jobs that call the IDO service, the vendor's service or the task scheduler.</summary>
+Public Class ServiceJobTests
+
+    <Fact>
+    Public Sub CalculateAdusAddsTheAduSheet()
+        Using server As New IdoServer()
+            Dim host As New AddInHost()
+            Dim url As String = Nothing
+            host.OnDialog = Sub(f)
+                                url = AddInHost.Find(Of TextBox)(f, "RuntimeUrlTextBox").Text
+                                AddInHost.Find(Of Button)(f, "OK_Button").PerformClick()
+                            End Sub
+            host.Click("CalculateAduButton", Function() host.Messages.Count > 0)
+            Assert.Equal("http://127.0.0.1:" & server.Port & "/IDORequestService/RequestService.aspx", url)
+            Assert.Equal({"The ADU calculations have finished successfully."}, host.Messages)
+            Dim sheet As Excel.Worksheet = host.Sheet("ADU")
+            Assert.Equal(68, sheet.UsedRange.Columns.Count)
+            Assert.Equal({"Item", "Description", "ADU"}, {sheet.Cells(1, 1).Value2, sheet.Cells(1, 2).Value2, sheet.Cells(1, 3).Value2})
+            Assert.True(sheet.UsedRange.Rows.Count > 1)
+            Assert.Equal("A-100", sheet.Cells(2, 1).Value2)
+            Assert.Equal("####0.00#####", sheet.Cells(2, 3).NumberFormat)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CalculateAdusCancelDoesNothingAndAWrongPasswordShowsTheServicesMessage()
+        Using server As New IdoServer()
+            Dim host As New AddInHost()
+            Dim asked As Boolean = False
+            host.OnDialog = Sub(f)
+                                asked = True
+                                AddInHost.Find(Of Button)(f, "Cancel_Button").PerformClick()
+                            End Sub
+            host.Click("CalculateAduButton", Function() asked)
+            Assert.Empty(host.Messages)
+
+            host.OnDialog = Sub(f)
+                                AddInHost.Find(Of TextBox)(f, "PasswordTextBox").Text = "wrong"
+                                AddInHost.Find(Of Button)(f, "OK_Button").PerformClick()
+                            End Sub
+            host.Click("CalculateAduButton", Function() host.Messages.Count > 0)
+            Assert.Contains("password", host.Messages.Single(), StringComparison.OrdinalIgnoreCase)
+            Assert.Equal({"Sheet1"}, host.SheetNames)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CurrencyRatesAddsTheRatesSheetAfterConfigInfo()
+        Using server As New IdoServer()
+            Dim host As New AddInHost()
+            host.Click("CreateConfigInfoButton")
+            host.Click("CurrencyRatesButton", Function() host.Messages.Count > 0)
+            Assert.Equal({"Currency Rates have been downloaded."}, host.Messages)
+            Assert.Equal({"ConfigInfo", "CurrencyRates", "Sheet1"}, host.SheetNames)
+            Dim sheet As Excel.Worksheet = host.Sheet("CurrencyRates")
+            Assert.Equal({"FromCurrCode", "ToCurrCode", "BuyRate", "SellRate", "EffDate", "UserCode"}, Enumerable.Range(1, 7).Select(Function(c) CStr(sheet.Cells(1, c).Value2)).Where(Function(v) v IsNot Nothing))
+            Assert.True(sheet.UsedRange.Rows.Count > 1)
+            Assert.IsType(Of Decimal)(sheet.Cells(2, 3).Value2)
+            Assert.IsType(Of Date)(sheet.Cells(2, 5).Value2)
+            Assert.Equal("MM/dd/yyyy hh:mm:ss AM/PM", sheet.Cells(2, 5).NumberFormat)
+            Assert.Equal("@", sheet.Cells(2, 1).NumberFormat)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub CurrencyRatesWithoutTheServiceAddsNoSheet()
+        IdoServer.UseVendorApi(IdoServer.FreePort())
+        Dim host As New AddInHost()
+        host.Click("CurrencyRatesButton", Function() host.Messages.Count > 0)
+        Assert.Equal({"Could Not retrieve currency rates."}, host.Messages)
+        Assert.Equal({"Sheet1"}, host.SheetNames)
+    End Sub
+
+    <Fact>
+    Public Sub ScheduleQueriesRefusesAnUnsavedWorkbookAndRegistersADailyTask()
+        Dim host As New AddInHost()
+        host.Click("ScheduleExceleratorButton")
+        Assert.Equal({"Please save current Excel file then try again."}, host.Messages)
+
+        Dim workbook As String = IO.Path.Combine(IO.Path.GetTempPath(), "Elno Tra " & Guid.NewGuid().ToString("N") & ".xml")
+        Dim tasks As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "TaskScheduler", "Tasks")
+        IO.Directory.CreateDirectory(tasks)
+        Dim before As String() = IO.Directory.GetFiles(tasks)
+        host.Excel.ActiveWorkbook.SaveAs(workbook)
+        host.Messages.Clear()
+        host.OnDialog = Sub(f) CType(f.AcceptButton, Button).PerformClick()
+        host.Click("ScheduleExceleratorButton", Function() host.Messages.Count > 0)
+        Dim added As String() = IO.Directory.GetFiles(tasks).Except(before).ToArray()
+        Try
+            Assert.StartsWith("Task Scheduled!", host.Messages.Single())
+            Dim task As XElement = XElement.Load(added.Single())
+            Assert.StartsWith("Excelerator Daily Process", IO.Path.GetFileName(added.Single()))
+            Assert.Equal("/file:""" & workbook & """", task...<Arguments>.Value)
+            Assert.EndsWith("ElnoTra.exe", task...<Command>.Value)
+            Assert.Equal("1", task...<DaysInterval>.Value)
+        Finally
+            For Each file As String In added
+                IO.File.Delete(file)
+            Next
+            IO.File.Delete(workbook)
+        End Try
+    End Sub
+
+End Class
