@@ -145,10 +145,10 @@ Public Module Ui
     ''' control of the process. That is this thread, which pumps messages as long as the tests run.
     ''' </summary>
     Private Function StartKeeper() As Thread
-        Dim ready As New ManualResetEvent(False)
+        Dim ready As New ManualResetEvent(False), first As Control = Nothing
         Dim keeper As New Thread(
             Sub()
-                Dim first As New Control()
+                first = New Control()
                 first.CreateControl()
                 ready.Set()
                 Application.Run()
@@ -156,6 +156,8 @@ Public Module Ui
         keeper.SetApartmentState(ApartmentState.STA)
         keeper.Start()
         ready.WaitOne()
+        ' The message loop ends before the test domain unloads, so no thread is aborted inside it.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() first.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
         Return keeper
     End Function
 

@@ -47,6 +47,8 @@ Public Class AddInHost
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         ready.WaitOne()
+        ' The message loop ends before the test domain unloads, so no thread is aborted inside it.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() ui.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
         Return ui
     End Function
 

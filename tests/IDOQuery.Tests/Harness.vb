@@ -82,6 +82,8 @@ Public Module Ui
         thread.SetApartmentState(ApartmentState.STA)
         thread.Start()
         ready.WaitOne()
+        ' The message loop ends before the test domain unloads, so no thread is aborted inside it.
+        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() host.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
         Return host
     End Function
 
