@@ -31,25 +31,31 @@ Public Class SkyApiFunctions
     End Function
 
 
+    ''' <summary>
+    ''' The Basic authorization that the vendor's service takes: the program's name and the MD5 of it.
+    ''' </summary>
+    Private Shared Function Authorization() As String
+        Dim strHash As String = ""
+        Dim toEncrypt As Byte()
+        Dim md5Obj As New System.Security.Cryptography.MD5CryptoServiceProvider()
+        toEncrypt = New System.Text.UnicodeEncoding(False, True).GetBytes(PROGRAM_NAME)
+        toEncrypt = md5Obj.ComputeHash(toEncrypt)
+        For Each ab As Byte In toEncrypt
+            strHash += ab.ToString("x2")
+        Next
+        Return "Basic " & Convert.ToBase64String(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(PROGRAM_NAME & ":" & strHash))
+    End Function
+
     Private Shared Async Function GetDemoCredentials(url As String) As Task(Of Credentials)
         Dim rVal As New Credentials
         Try
-            Dim strHash As String = ""
-            Dim toEncrypt As Byte()
-            Dim md5Obj As New System.Security.Cryptography.MD5CryptoServiceProvider()
-            toEncrypt = New System.Text.UnicodeEncoding(False, True).GetBytes(PROGRAM_NAME)
-            toEncrypt = md5Obj.ComputeHash(toEncrypt)
-            For Each ab As Byte In toEncrypt
-                strHash += ab.ToString("x2")
-            Next
-
             Dim request As HttpWebRequest = HttpWebRequest.Create(url)
             request.ContentType = "application/json"
             request.Method = "GET"
             request.Timeout = Integer.MaxValue
             request.ReadWriteTimeout = Integer.MaxValue
             request.ContinueTimeout = Integer.MaxValue
-            request.Headers.Add("Authorization", ("Basic " & Convert.ToBase64String(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(PROGRAM_NAME & ":" & strHash))))
+            request.Headers.Add("Authorization", Authorization())
             Using response As HttpWebResponse = Await request.GetResponseAsync
                 If response.StatusCode = HttpStatusCode.OK Then
                     Using sr = New System.IO.StreamReader(response.GetResponseStream())
@@ -79,15 +85,6 @@ Public Class SkyApiFunctions
         rVal.Columns.Add("EffDate", GetType(DateTime))
         rVal.Columns.Add("UserCode", GetType(String))
         Try
-            Dim strHash As String = ""
-            Dim toEncrypt As Byte()
-            Dim md5Obj As New System.Security.Cryptography.MD5CryptoServiceProvider()
-            toEncrypt = New System.Text.UnicodeEncoding(False, True).GetBytes(PROGRAM_NAME)
-            toEncrypt = md5Obj.ComputeHash(toEncrypt)
-            For Each ab As Byte In toEncrypt
-                strHash += ab.ToString("x2")
-            Next
-
             Dim url As String = BASE_URL & "/CurrencyRates"
             If Not String.IsNullOrEmpty(fromCurrCode) OrElse Not String.IsNullOrEmpty(toCurrCode) Then
                 url += "?from=" & Uri.EscapeDataString(If(fromCurrCode, "")) & "&to=" & Uri.EscapeDataString(If(toCurrCode, ""))
@@ -96,7 +93,7 @@ Public Class SkyApiFunctions
             Dim request As HttpWebRequest = HttpWebRequest.Create(url)
             request.ContentType = "application/json"
             request.Method = "GET"
-            request.Headers.Add("Authorization", ("Basic " & Convert.ToBase64String(System.Text.Encoding.GetEncoding("ISO-8859-1").GetBytes(PROGRAM_NAME & ":" & strHash))))
+            request.Headers.Add("Authorization", Authorization())
             Using response As HttpWebResponse = Await request.GetResponseAsync
                 If response.StatusCode = HttpStatusCode.OK Then
                     Using sr = New System.IO.StreamReader(response.GetResponseStream())
