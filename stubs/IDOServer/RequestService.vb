@@ -21,7 +21,9 @@ Module RequestService
                     session = OpenSession(CStr(requestData.Element("UserID")), CStr(requestData.Element("Password")), CStr(requestData.Element("ConfigName")))
                     result.Add(New XElement("UserID", CStr(requestData.Element("UserID"))), New XElement("LoginResult", "Success"))
                 Case "Reserved"
-                    ' DiscardMetadataCache: the metadata is computed on each request, there is no cache.
+                    ' DiscardMetadataCache: the metadata is computed on each request, there is no cache; the
+                    ' request is told on the console.
+                    Console.WriteLine(CStr(header.Attribute("Command")) & " " & CStr(header.Attribute("Configuration")))
                 Case Else
                     CheckSession(session)
                     Select Case type

@@ -1,50 +1,6 @@
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
 Imports NPOI.SS.UserModel
-
-''' <summary>
-''' Starts the IDO stand-in server of stubs/ on a free loopback port, with its SharePoint uploads
-''' in a folder of its own, and stops it when disposed.
-''' </summary>
-Public Class IdoServer
-    Implements IDisposable
-
-    Public ReadOnly Port As Integer
-    Public ReadOnly Uploads As String = Path.Combine(Path.GetTempPath(), "elnotra-sp-" & Guid.NewGuid().ToString("N"))
-    Private ReadOnly _process As Process
-
-    Public Sub New()
-        Dim listener As New TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        Port = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
-        Dim exe As String = Path.GetFullPath(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "IDOServer", "bin", "Debug", "IDOServer.exe"))
-        _process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & Port & " """ & Uploads & """") With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        For i As Integer = 1 To 100
-            Try
-                Using client As New TcpClient("127.0.0.1", Port)
-                    Return
-                End Using
-            Catch
-                Thread.Sleep(100)
-            End Try
-        Next
-        Throw New Exception("The IDO stand-in server did not start.")
-    End Sub
-
-    Public ReadOnly Property Url As String
-        Get
-            Return "http://127.0.0.1:" & Port & "/IDORequestService/RequestService.aspx"
-        End Get
-    End Property
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not _process.HasExited Then _process.Kill()
-        _process.Dispose()
-        If Directory.Exists(Uploads) Then Directory.Delete(Uploads, True)
-    End Sub
-End Class
 
 ''' <summary>
 ''' Workbooks made for a test in a folder of their own: a ConfigInfo sheet laid out as the
@@ -138,32 +94,12 @@ End Class
 ''' </summary>
 Public Module Ui
 
-    Private ReadOnly _keeper As Thread = StartKeeper()
-
     ''' <summary>
-    ''' Mono's WinForms context posts every await continuation to the thread that made the first
-    ''' control of the process. That is this thread, which pumps messages as long as the tests run.
+    ''' Called before any form is made: Mono's WinForms context posts every await continuation to
+    ''' the thread that made the first control of the process, the shared UI thread.
     ''' </summary>
-    Private Function StartKeeper() As Thread
-        Dim ready As New ManualResetEvent(False), first As Control = Nothing
-        Dim keeper As New Thread(
-            Sub()
-                first = New Control()
-                first.CreateControl()
-                ready.Set()
-                Application.Run()
-            End Sub) With {.IsBackground = True}
-        keeper.SetApartmentState(ApartmentState.STA)
-        keeper.Start()
-        ready.WaitOne()
-        ' The message loop ends before the test domain unloads, so no thread is aborted inside it.
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() first.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
-        Return keeper
-    End Function
-
-    ''' <summary>Called before any form is made.</summary>
     Public Sub KeepUiThread()
-        _keeper.Join(0)
+        Dim started As Boolean = UiHost.IsHandleCreated
     End Sub
 
     Public Sub Play(ByVal run As Action, ParamArray steps As Func(Of Boolean)())
@@ -210,15 +146,6 @@ Public Module Ui
         Dim m As MethodInfo = form.GetType().GetMethod(method, BindingFlags.Instance Or BindingFlags.NonPublic)
         form.BeginInvoke(New Action(Sub() m.Invoke(form, args)))
         Return True
-    End Function
-
-    ''' <summary>Closes the open message box and hands its text on; Nothing while none is open.</summary>
-    Public Function MessageText() As String
-        Dim box As Form = Application.OpenForms.Cast(Of Form)().FirstOrDefault(Function(f) f.GetType().Name = "MessageBoxForm")
-        If box Is Nothing Then Return Nothing
-        Dim text As String = CStr(box.GetType().GetField("msgbox_text", BindingFlags.Instance Or BindingFlags.NonPublic).GetValue(box))
-        box.Close()
-        Return text
     End Function
 
     ''' <summary>A step that waits for a message box whose text holds part, and closes it.</summary>

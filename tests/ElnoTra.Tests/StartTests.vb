@@ -57,19 +57,23 @@ Public Class StartTests
     End Sub
 
     <Fact>
-    Public Sub ShowLogOpensTheLogWhichFollowsTheRun()
-        Dim missing As String = Path.Combine(Path.GetTempPath(), "no-such-book.xlsx")
+    Public Sub ShowLogOpensTheLogWhichFollowsEachRunAfresh()
+        Dim first As String = Path.Combine(Path.GetTempPath(), "no-such-book.xlsx")
+        Dim second As String = Path.Combine(Path.GetTempPath(), "no-other-book.xlsx")
         Dim logText As String = Nothing
         Play(Sub() Application.Run(New MainForm),
              Message("The license key is invalid"),
              Function() Raise(Window(Of MainForm)(), "ShowLogButton_Click", Nothing, EventArgs.Empty),
-             Function() Window(Of ViewDebugLog)() IsNot Nothing AndAlso Raise(Window(Of MainForm)(), "FilePreProcessAsync", missing),
+             Function() Window(Of ViewDebugLog)() IsNot Nothing AndAlso Raise(Window(Of MainForm)(), "FilePreProcessAsync", first),
+             Message("Error loading Excel file"),
+             Function() Raise(Window(Of MainForm)(), "FilePreProcessAsync", second),
              Message("Error loading Excel file"),
              Function()
                  logText = Window(Of ViewDebugLog)().Controls.Find("DebugLogRichTextBox", True)(0).Text
                  Return True
              End Function)
-        Assert.Contains("Opening: no-such-book.xlsx", logText)
+        Assert.Contains("Opening: no-other-book.xlsx", logText)
+        Assert.DoesNotContain("no-such-book.xlsx", logText)
     End Sub
 
 End Class

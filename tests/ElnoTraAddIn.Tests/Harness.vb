@@ -1,4 +1,3 @@
-Imports System.Net.Sockets
 Imports System.Reflection
 Imports System.Threading
 Imports Excel = Microsoft.Office.Interop.Excel
@@ -33,23 +32,13 @@ Public Class AddInHost
     End Sub
 
     Private Shared Function StartUi() As Control
-        Dim ready As New ManualResetEvent(False), ui As Control = Nothing
-        Dim thread As New Thread(
+        UiHost.Invoke(
             Sub()
-                ui = New Control()
-                ui.CreateControl()
                 Dim timer As New Windows.Forms.Timer With {.Interval = 50}
                 AddHandler timer.Tick, AddressOf AnswerForms
                 timer.Start()
-                ready.Set()
-                Application.Run()
-            End Sub) With {.IsBackground = True}
-        thread.SetApartmentState(ApartmentState.STA)
-        thread.Start()
-        ready.WaitOne()
-        ' The message loop ends before the test domain unloads, so no thread is aborted inside it.
-        AddHandler AppDomain.CurrentDomain.DomainUnload, Sub() ui.Invoke(New MethodInvoker(AddressOf Application.ExitThread))
-        Return ui
+            End Sub)
+        Return UiHost
     End Function
 
     Private Shared Sub AnswerForms(sender As Object, e As EventArgs)
@@ -102,59 +91,4 @@ Public Class AddInHost
     Public Shared Function Find(Of T As Control)(form As Form, name As String) As T
         Return CType(form.Controls.Find(name, True).Single(), T)
     End Function
-End Class
-
-''' <summary>
-''' The IDO stand-in server of stubs/ on a free loopback port, with the program's SkyApiBaseUrl
-''' setting pointed at it; stopped when disposed.
-''' </summary>
-Public Class IdoServer
-    Implements IDisposable
-
-    Public ReadOnly Port As Integer = FreePort()
-    Private ReadOnly _process As Process
-
-    Public Sub New()
-        Dim exe As String = IO.Path.GetFullPath(IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "..", "..", "..", "..", "stubs", "IDOServer", "bin", "Debug", "IDOServer.exe"))
-        _process = Process.Start(New ProcessStartInfo("mono", """" & exe & """ " & Port) With {.UseShellExecute = False, .RedirectStandardOutput = True})
-        _process.StandardOutput.ReadLine()
-        Try
-            UseVendorApi(Port)
-        Catch
-            Dispose()
-            Throw
-        End Try
-    End Sub
-
-    Public Shared Function FreePort() As Integer
-        Dim listener As New TcpListener(Net.IPAddress.Loopback, 0)
-        listener.Start()
-        FreePort = CType(listener.LocalEndpoint, Net.IPEndPoint).Port
-        listener.Stop()
-    End Function
-
-    ''' <summary>
-    ''' Points the program's SkyApiBaseUrl setting at the port. Mono reads it through one of two
-    ''' configuration systems: its own builds AppSettings afresh on every read from the configuration
-    ''' loaded at start, so the setting is changed there; the one System.Web puts in its place keeps
-    ''' the collection it built, so that is changed.
-    ''' </summary>
-    Public Shared Sub UseVendorApi(port As Integer)
-        Dim url As String = "http://127.0.0.1:" & port & "/api"
-        Dim settings As Specialized.NameValueCollection = Configuration.ConfigurationManager.AppSettings
-        Dim system As Object = GetType(Configuration.ConfigurationManager).GetField("configSystem", BindingFlags.NonPublic Or BindingFlags.Static).GetValue(Nothing)
-        Dim loaded As PropertyInfo = system.GetType().GetProperty("Configuration", BindingFlags.NonPublic Or BindingFlags.Instance)
-        If loaded IsNot Nothing Then
-            CType(loaded.GetValue(system), Configuration.Configuration).AppSettings.Settings("SkyApiBaseUrl").Value = url
-        Else
-            GetType(Specialized.NameObjectCollectionBase).GetField("_readOnly", BindingFlags.Instance Or BindingFlags.NonPublic).SetValue(settings, False)
-            settings.Set("SkyApiBaseUrl", url)
-        End If
-        If Configuration.ConfigurationManager.AppSettings("SkyApiBaseUrl") <> url Then Throw New InvalidOperationException("SkyApiBaseUrl could not be set for " & system.GetType().FullName)
-    End Sub
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        If Not _process.HasExited Then _process.Kill()
-        _process.Dispose()
-    End Sub
 End Class

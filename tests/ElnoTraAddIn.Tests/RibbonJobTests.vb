@@ -67,8 +67,12 @@ Public Class RibbonJobTests
 
     <Fact>
     Public Sub FormsAndFieldsListsFiltersFormsAndShowsTheSelectedFormsFields()
-        StringsDB.Load()
         Dim host As New AddInHost()
+        ' The ribbon's Load loads the string database in the background.
+        Dim started As Date = Date.Now
+        Do Until StringsDB.Forms.Count > 0 OrElse Date.Now - started > TimeSpan.FromSeconds(10)
+            Threading.Thread.Sleep(50)
+        Loop
         Dim forms As New List(Of Integer), fields As New List(Of String)
         host.OnDialog =
             Sub(f)
@@ -104,6 +108,9 @@ Public Class RibbonJobTests
             found = IDOQueryProcesses()
             Threading.Thread.Sleep(20)
         Loop
+        ' IDOQuery came up when it still runs a while later: one that fails at start has ended.
+        Threading.Thread.Sleep(5000)
+        Dim running As List(Of Integer) = IDOQueryProcesses()
         For Each id As Integer In found
             Try
                 Process.GetProcessById(id).Kill()
@@ -111,13 +118,15 @@ Public Class RibbonJobTests
             End Try
         Next
         Assert.NotEmpty(found)
+        Assert.Equal(found, running)
     End Sub
 
-    ''' <summary>This test run's child processes that run IDOQuery.exe.</summary>
+    ''' <summary>This test run's child processes that run IDOQuery.exe, ended ones (zombies) left out.</summary>
     Private Shared Function IDOQueryProcesses() As List(Of Integer)
         Dim own As String = Process.GetCurrentProcess().Id.ToString()
         Return (From dir In IO.Directory.GetDirectories("/proc") Let id = IO.Path.GetFileName(dir)
-                Where id.All(AddressOf Char.IsDigit) AndAlso ReadProc(dir & "/cmdline").Contains("IDOQuery.exe") AndAlso ReadProc(dir & "/stat").Split(")"c).Last().Split(" "c)(2) = own
+                Where id.All(AddressOf Char.IsDigit) AndAlso ReadProc(dir & "/cmdline").Contains("IDOQuery.exe") Let stat = ReadProc(dir & "/stat").Split(")"c).Last().Split(" "c)
+                Where stat.Length > 2 AndAlso stat(2) = own AndAlso stat(1) <> "Z"
                 Select CInt(id)).ToList()
     End Function
 

@@ -6,67 +6,82 @@ Public Class ServiceJobTests
     <Fact>
     Public Sub CalculateAdusAddsTheAduSheet()
         Using server As New IdoServer()
-            Dim host As New AddInHost()
-            Dim url As String = Nothing
-            host.OnDialog = Sub(f)
-                                url = AddInHost.Find(Of TextBox)(f, "RuntimeUrlTextBox").Text
-                                AddInHost.Find(Of Button)(f, "OK_Button").PerformClick()
-                            End Sub
-            host.Click("CalculateAduButton", Function() host.Messages.Count > 0)
-            Assert.Equal("http://127.0.0.1:" & server.Port & "/IDORequestService/RequestService.aspx", url)
-            Assert.Equal({"The ADU calculations have finished successfully."}, host.Messages)
-            Dim sheet As Excel.Worksheet = host.Sheet("ADU")
-            Assert.Equal(68, sheet.UsedRange.Columns.Count)
-            Assert.Equal({"Item", "Description", "ADU"}, {sheet.Cells(1, 1).Value2, sheet.Cells(1, 2).Value2, sheet.Cells(1, 3).Value2})
-            Assert.True(sheet.UsedRange.Rows.Count > 1)
-            Assert.Equal("A-100", sheet.Cells(2, 1).Value2)
-            Assert.Equal("####0.00#####", sheet.Cells(2, 3).NumberFormat)
+            IdoServer.RunWithVendorApi(server.Port, AddressOf CalculateAdus)
         End Using
+    End Sub
+
+    Private Shared Sub CalculateAdus()
+        Dim host As New AddInHost()
+        Dim url As String = Nothing
+        host.OnDialog = Sub(f)
+                            url = AddInHost.Find(Of TextBox)(f, "RuntimeUrlTextBox").Text
+                            AddInHost.Find(Of Button)(f, "OK_Button").PerformClick()
+                        End Sub
+        host.Click("CalculateAduButton", Function() host.Messages.Count > 0)
+        Assert.Equal("http://127.0.0.1:" & CInt(AppDomain.CurrentDomain.GetData("Port")) & "/IDORequestService/RequestService.aspx", url)
+        Assert.Equal({"The ADU calculations have finished successfully."}, host.Messages)
+        Dim sheet As Excel.Worksheet = host.Sheet("ADU")
+        Assert.Equal(68, sheet.UsedRange.Columns.Count)
+        Assert.Equal({"Item", "Description", "ADU"}, {sheet.Cells(1, 1).Value2, sheet.Cells(1, 2).Value2, sheet.Cells(1, 3).Value2})
+        Assert.True(sheet.UsedRange.Rows.Count > 1)
+        Assert.Equal("A-100", sheet.Cells(2, 1).Value2)
+        Assert.Equal("####0.00#####", sheet.Cells(2, 3).NumberFormat)
     End Sub
 
     <Fact>
     Public Sub CalculateAdusCancelDoesNothingAndAWrongPasswordShowsTheServicesMessage()
         Using server As New IdoServer()
-            Dim host As New AddInHost()
-            Dim asked As Boolean = False
-            host.OnDialog = Sub(f)
-                                asked = True
-                                AddInHost.Find(Of Button)(f, "Cancel_Button").PerformClick()
-                            End Sub
-            host.Click("CalculateAduButton", Function() asked)
-            Assert.Empty(host.Messages)
-
-            host.OnDialog = Sub(f)
-                                AddInHost.Find(Of TextBox)(f, "PasswordTextBox").Text = "wrong"
-                                AddInHost.Find(Of Button)(f, "OK_Button").PerformClick()
-                            End Sub
-            host.Click("CalculateAduButton", Function() host.Messages.Count > 0)
-            Assert.Contains("password", host.Messages.Single(), StringComparison.OrdinalIgnoreCase)
-            Assert.Equal({"Sheet1"}, host.SheetNames)
+            IdoServer.RunWithVendorApi(server.Port, AddressOf CancelAndWrongPassword)
         End Using
+    End Sub
+
+    Private Shared Sub CancelAndWrongPassword()
+        Dim host As New AddInHost()
+        Dim asked As Boolean = False
+        host.OnDialog = Sub(f)
+                            asked = True
+                            AddInHost.Find(Of Button)(f, "Cancel_Button").PerformClick()
+                        End Sub
+        host.Click("CalculateAduButton", Function() asked)
+        Assert.Empty(host.Messages)
+
+        host.OnDialog = Sub(f)
+                            AddInHost.Find(Of TextBox)(f, "PasswordTextBox").Text = "wrong"
+                            AddInHost.Find(Of Button)(f, "OK_Button").PerformClick()
+                        End Sub
+        host.Click("CalculateAduButton", Function() host.Messages.Count > 0)
+        Assert.Contains("password", host.Messages.Single(), StringComparison.OrdinalIgnoreCase)
+        Assert.Equal({"Sheet1"}, host.SheetNames)
     End Sub
 
     <Fact>
     Public Sub CurrencyRatesAddsTheRatesSheetAfterConfigInfo()
         Using server As New IdoServer()
-            Dim host As New AddInHost()
-            host.Click("CreateConfigInfoButton")
-            host.Click("CurrencyRatesButton", Function() host.Messages.Count > 0)
-            Assert.Equal({"Currency Rates have been downloaded."}, host.Messages)
-            Assert.Equal({"ConfigInfo", "CurrencyRates", "Sheet1"}, host.SheetNames)
-            Dim sheet As Excel.Worksheet = host.Sheet("CurrencyRates")
-            Assert.Equal({"FromCurrCode", "ToCurrCode", "BuyRate", "SellRate", "EffDate", "UserCode"}, Enumerable.Range(1, 7).Select(Function(c) CStr(sheet.Cells(1, c).Value2)).Where(Function(v) v IsNot Nothing))
-            Assert.True(sheet.UsedRange.Rows.Count > 1)
-            Assert.IsType(Of Decimal)(sheet.Cells(2, 3).Value2)
-            Assert.IsType(Of Date)(sheet.Cells(2, 5).Value2)
-            Assert.Equal("MM/dd/yyyy hh:mm:ss AM/PM", sheet.Cells(2, 5).NumberFormat)
-            Assert.Equal("@", sheet.Cells(2, 1).NumberFormat)
+            IdoServer.RunWithVendorApi(server.Port, AddressOf CurrencyRates)
         End Using
+    End Sub
+
+    Private Shared Sub CurrencyRates()
+        Dim host As New AddInHost()
+        host.Click("CreateConfigInfoButton")
+        host.Click("CurrencyRatesButton", Function() host.Messages.Count > 0)
+        Assert.Equal({"Currency Rates have been downloaded."}, host.Messages)
+        Assert.Equal({"ConfigInfo", "CurrencyRates", "Sheet1"}, host.SheetNames)
+        Dim sheet As Excel.Worksheet = host.Sheet("CurrencyRates")
+        Assert.Equal({"FromCurrCode", "ToCurrCode", "BuyRate", "SellRate", "EffDate", "UserCode"}, Enumerable.Range(1, 7).Select(Function(c) CStr(sheet.Cells(1, c).Value2)).Where(Function(v) v IsNot Nothing))
+        Assert.True(sheet.UsedRange.Rows.Count > 1)
+        Assert.IsType(Of Decimal)(sheet.Cells(2, 3).Value2)
+        Assert.IsType(Of Date)(sheet.Cells(2, 5).Value2)
+        Assert.Equal("MM/dd/yyyy hh:mm:ss AM/PM", sheet.Cells(2, 5).NumberFormat)
+        Assert.Equal("@", sheet.Cells(2, 1).NumberFormat)
     End Sub
 
     <Fact>
     Public Sub CurrencyRatesWithoutTheServiceAddsNoSheet()
-        IdoServer.UseVendorApi(IdoServer.FreePort())
+        IdoServer.RunWithVendorApi(IdoServer.FreePort(), AddressOf CurrencyRatesWithoutTheService)
+    End Sub
+
+    Private Shared Sub CurrencyRatesWithoutTheService()
         Dim host As New AddInHost()
         host.Click("CurrencyRatesButton", Function() host.Messages.Count > 0)
         Assert.Equal({"Could Not retrieve currency rates."}, host.Messages)

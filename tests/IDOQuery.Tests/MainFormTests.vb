@@ -2,17 +2,17 @@
 ''' IDOQuery's jobs, each run through MainForm's own handlers against the IDO stand-in server.
 ''' </summary>
 Public Class MainFormTests
-    Implements IClassFixture(Of IdoServerFixture)
+    Implements IClassFixture(Of IdoServer)
 
     Private ReadOnly _server As IdoServer
 
-    Public Sub New(ByVal fixture As IdoServerFixture)
-        _server = fixture.Server
+    Public Sub New(ByVal server As IdoServer)
+        _server = server
     End Sub
 
     ''' <summary>Saves a connection to the stand-in, as Connect does, and the query settings.</summary>
     Private Sub SaveConnection(ByVal password As String)
-        IDOConnectionSettings.RuntimeUrl = _server.RuntimeUrl
+        IDOConnectionSettings.RuntimeUrl = _server.Url
         IDOConnectionSettings.Username = "demo"
         IDOConnectionSettings.Password = Crypto.Encrypt(password)
         IDOConnectionSettings.Config = "DEMO"
@@ -53,7 +53,7 @@ Public Class MainFormTests
 
     <Fact>
     Public Sub ConnectAsksTheCredentialsServiceWhenNoUrlIsSaved()
-        Assert.Equal(_server.RuntimeUrl & "|demo|demo123|DEMO|demo123", _server.RunWithCredentialsService(AddressOf ConnectWithCredentialsService))
+        Assert.Equal(_server.Url & "|demo|demo123|DEMO|demo123", IdoServer.RunWithVendorApi(_server.Port, AddressOf ConnectWithCredentialsService))
     End Sub
 
     Private Shared Sub ConnectWithCredentialsService()
@@ -148,7 +148,7 @@ Public Class MainFormTests
                  Return True
              End Function}).Concat(save).ToArray())
 
-        Dim client As New IDOClient(New ServiceModel.BasicHttpBinding(), New ServiceModel.EndpointAddress(_server.RuntimeUrl))
+        Dim client As New IDOClient(New ServiceModel.BasicHttpBinding(), New ServiceModel.EndpointAddress(_server.Url))
         Dim token = client.CreateSessionToken("demo", "demo123", "DEMO")
         Dim saved = client.LoadDataSet(token, "SLItems", "Item,Description", "Description LIKE '%" & item & "'", "", "", 0).Tables(0)
         Assert.Equal(2, saved.Rows.Count)
@@ -161,7 +161,7 @@ Public Class MainFormTests
         Play(Function() New MainForm(),
              AddressOf Connected, AddressOf AnswerConnect,
              Function(f) Click(f, "DiscardIdoCache_Click"),
-             Function(f) Not f.tspbBusy.Visible AndAlso MessageText() Is Nothing,
+             Function(f) Not f.tspbBusy.Visible AndAlso MessageText() Is Nothing AndAlso _server.Output.Contains("DiscardMetadataCache DEMO"),
              Function(f) Click(f, "About_Click"),
              Function(f)
                  Dim dlg = Dialog(Of About)()
@@ -173,14 +173,4 @@ Public Class MainFormTests
         Assert.Equal("About IDOQuery", about)
     End Sub
 
-End Class
-
-Public Class IdoServerFixture
-    Implements IDisposable
-
-    Public ReadOnly Server As New IdoServer()
-
-    Public Sub Dispose() Implements IDisposable.Dispose
-        Server.Dispose()
-    End Sub
 End Class

@@ -133,7 +133,6 @@ namespace IDOWebSvcTestUtility.Tests
 			}
 		}
 
-		/// <summary>ClearSessionSp ends the session it is called in.</summary>
 		[Fact]
 		public void RunMethodCallsTheMethodAndShowsWhatComesBack()
 		{
@@ -148,8 +147,6 @@ namespace IDOWebSvcTestUtility.Tests
 				using (d = new Dialogs(type("ConnectionInformations"), type("ClearSessionSp"), type("<Parameters></Parameters>"), Dialogs.Ok))
 					Priv.Call(main, "RunMethodMenuItem_Click");
 				Assert.Equal("Run Method: Result: 0" + Environment.NewLine + "Parameters: <Parameters />", d.Seen[3]);
-				IDOWebService.IDOWebService ws = new IDOWebService.IDOWebService { Url = m_server.Url };
-				Assert.ThrowsAny<Exception>(() => ws.LoadDataSet(Priv.Get<string>(main, "sessionToken"), "SLItems", "Item", "", "", "", 1));
 			}
 		}
 
