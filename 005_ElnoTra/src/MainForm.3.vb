@@ -321,7 +321,7 @@ Partial Public Class MainForm
                     If OutputDirectory.EndsWith("\") = False Then
                         OutputFileName = OutputDirectory.Substring(OutputDirectory.LastIndexOf("\") + 1)
 
-                        OutputDirectory = System.IO.Path.GetDirectoryName(OutputDirectory.Replace(OutputFileName, ""))
+                        OutputDirectory = System.IO.Path.GetDirectoryName(OutputDirectory.Substring(0, OutputDirectory.LastIndexOf("\") + 1))
                     Else
                         ' path ends with '\'. use workbook name
                         OutputFileName = System.IO.Path.GetFileNameWithoutExtension(FileName)
@@ -363,7 +363,7 @@ Partial Public Class MainForm
                         ' Split on "/": a value ending in "/Docs/Report" gives the file name
                         ' "Report" and a directory ending in "/Docs/".
                         OutputFileName = OutputDirectory.Substring(OutputDirectory.LastIndexOf("/") + 1)
-                        OutputDirectory = OutputDirectory.Replace(OutputFileName, "")
+                        OutputDirectory = OutputDirectory.Substring(0, OutputDirectory.LastIndexOf("/") + 1)
                     Else
                         ' path ends with '/'. use workbook name
                         OutputFileName = System.IO.Path.GetFileNameWithoutExtension(FileName)
@@ -423,7 +423,7 @@ Partial Public Class MainForm
                     ' under a bare name in the current directory.
                     If OutputDirectory.EndsWith("\") = False Then
                         OutputFileName = OutputDirectory.Substring(OutputDirectory.LastIndexOf("\") + 1)
-                        OutputDirectory = OutputDirectory.Replace(OutputFileName, "")
+                        OutputDirectory = OutputDirectory.Substring(0, OutputDirectory.LastIndexOf("\") + 1)
                     Else
                         ' path ends with '\'. use workbook name
                         OutputFileName = System.IO.Path.GetFileNameWithoutExtension(FileName)

@@ -30,7 +30,8 @@ Public Class SnapshotTests
     <Fact>
     Public Sub LocalFolderGetsADatedWorkbookAndPdf()
         Using book As New Book(".xlsx")
-            Dim local As String = Directory.CreateDirectory(Path.Combine(book.Folder, "snap")).FullName
+            ' A named target in a folder of the same name lands in that folder.
+            Dim local As String = Directory.CreateDirectory(Path.Combine(book.Folder, "Report")).FullName
             book.Row(_server.Url, "Trans", "FILTERSELECT", "SLMatltrans", "Filter", "Item = 'A-300'", "Snapshot Local Directory", local.Replace("/", "\") & "\Report", "Hide Sheet", "x", "Archive Sheet", "x")
             book.Row(_server.Url, "Hoses", "FILTERSELECT", "SLMatltrans", "Filter", "Item = 'B-200'", "Snapshot Local Directory", local.Replace("/", "\") & "\", "Snapshot PDF", "x")
             RunInWindow(book)
