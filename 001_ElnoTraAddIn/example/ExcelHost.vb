@@ -71,7 +71,7 @@ Public Class HostForm
     End Function
 
     Private Sub SaveButton_Click(sender As Object, e As EventArgs)
-        Using dialog As New SaveFileDialog With {.Filter = "XML Spreadsheet (*.xml)|*.xml", .FileName = _excel.ActiveWorkbook.Name & ".xml"}
+        Using dialog As New SaveFileDialog With {.Filter = "Excel Workbook (*.xlsx)|*.xlsx", .FileName = IO.Path.GetFileNameWithoutExtension(_excel.ActiveWorkbook.Name) & ".xlsx"}
             If dialog.ShowDialog(Me) = DialogResult.OK Then _excel.ActiveWorkbook.SaveAs(dialog.FileName)
         End Using
         ShowWorkbook()

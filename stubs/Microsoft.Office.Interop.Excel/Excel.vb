@@ -2,8 +2,12 @@
 ' here: an in-memory application with workbooks, worksheets, ranges and cells, holding only the
 ' members that the ElnoTra add-in and its example host call. Calls that the add-in makes late-bound
 ' through Cells(r, c) keep Excel's member and parameter names. Formats set on a range are kept as
-' areas of the sheet; the last area set that covers a cell gives its value.
+' areas of the sheet; the last area set that covers a cell gives its value. SaveAs writes a real
+' workbook through NPOI.
 Imports System.Runtime.InteropServices
+Imports NPOI.HSSF.UserModel
+Imports NPOI.SS.UserModel
+Imports NPOI.XSSF.UserModel
 
 Namespace Microsoft.Office.Interop.Excel
 
@@ -134,40 +138,40 @@ Namespace Microsoft.Office.Interop.Excel
             End Get
         End Property
 
-        ''' <summary>Writes the workbook as an XML spreadsheet (values only) and takes the file's name.</summary>
+        ''' <summary>
+        ''' Writes the workbook through NPOI, as .xls when the name ends in ".xls" and .xlsx otherwise:
+        ''' its sheets, numbers, text, dates as dates and text starting with "=" as formulas, as Excel
+        ''' takes them. The workbook takes the file's name.
+        ''' </summary>
         Public Sub SaveAs(Filename As Object)
-            Dim path As String = IO.Path.GetFullPath(CStr(Filename))
-            Dim settings As New Xml.XmlWriterSettings With {.Indent = True}
-            Const ss As String = "urn:schemas-microsoft-com:office:spreadsheet"
-            Using w As Xml.XmlWriter = Xml.XmlWriter.Create(path, settings)
-                w.WriteProcessingInstruction("mso-application", "progid=""Excel.Sheet""")
-                w.WriteStartElement("Workbook", ss)
-                w.WriteAttributeString("xmlns", "ss", Nothing, ss)
-                For Each sheet As Worksheet In Worksheets
-                    w.WriteStartElement("Worksheet", ss)
-                    w.WriteAttributeString("Name", ss, sheet.Name)
-                    w.WriteStartElement("Table", ss)
-                    For Each row In sheet.Values.GroupBy(Function(v) v.Key.Item1).OrderBy(Function(g) g.Key)
-                        w.WriteStartElement("Row", ss)
-                        w.WriteAttributeString("Index", ss, row.Key.ToString())
-                        For Each cell In row.OrderBy(Function(v) v.Key.Item2)
-                            w.WriteStartElement("Cell", ss)
-                            w.WriteAttributeString("Index", ss, cell.Key.Item2.ToString())
-                            w.WriteStartElement("Data", ss)
-                            w.WriteAttributeString("Type", ss, If(TypeOf cell.Value Is String, "String", "Number"))
-                            w.WriteString(Convert.ToString(cell.Value, Globalization.CultureInfo.InvariantCulture))
-                            w.WriteEndElement()
-                            w.WriteEndElement()
-                        Next
-                        w.WriteEndElement()
-                    Next
-                    w.WriteEndElement()
-                    w.WriteEndElement()
+            Dim path As String = System.IO.Path.GetFullPath(CStr(Filename))
+            Dim book As IWorkbook = If(System.IO.Path.GetExtension(path).Equals(".xls", StringComparison.OrdinalIgnoreCase), CType(New HSSFWorkbook(), IWorkbook), New XSSFWorkbook())
+            Dim dateStyle As ICellStyle = book.CreateCellStyle()
+            dateStyle.DataFormat = book.CreateDataFormat().GetFormat("m/d/yyyy h:mm")
+            For Each sheet As Worksheet In Worksheets
+                Dim target As ISheet = book.CreateSheet(sheet.Name)
+                For Each v In sheet.Values
+                    Dim cell As ICell = If(target.GetRow(v.Key.Item1 - 1), target.CreateRow(v.Key.Item1 - 1)).CreateCell(v.Key.Item2 - 1)
+                    Dim text As String = TryCast(v.Value, String)
+                    If text IsNot Nothing AndAlso text.Length > 1 AndAlso text.StartsWith("=") Then
+                        cell.SetCellFormula(text.Substring(1))
+                    ElseIf TypeOf v.Value Is Date Then
+                        cell.SetCellValue(CDate(v.Value))
+                        cell.CellStyle = dateStyle
+                    ElseIf TypeOf v.Value Is Boolean Then
+                        cell.SetCellValue(CBool(v.Value))
+                    ElseIf text Is Nothing AndAlso IsNumeric(v.Value) Then
+                        cell.SetCellValue(Convert.ToDouble(v.Value))
+                    Else
+                        cell.SetCellValue(Convert.ToString(v.Value, Globalization.CultureInfo.InvariantCulture))
+                    End If
                 Next
-                w.WriteEndElement()
+            Next
+            Using stream As New System.IO.FileStream(path, System.IO.FileMode.Create)
+                book.Write(stream)
             End Using
             _fullName = path
-            Name = IO.Path.GetFileName(path)
+            Name = System.IO.Path.GetFileName(path)
         End Sub
     End Class
 

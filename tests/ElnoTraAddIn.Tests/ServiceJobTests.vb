@@ -79,7 +79,7 @@ Public Class ServiceJobTests
         host.Click("ScheduleExceleratorButton")
         Assert.Equal({"Please save current Excel file then try again."}, host.Messages)
 
-        Dim workbook As String = IO.Path.Combine(IO.Path.GetTempPath(), "Elno Tra " & Guid.NewGuid().ToString("N") & ".xml")
+        Dim workbook As String = IO.Path.Combine(IO.Path.GetTempPath(), "Elno Tra " & Guid.NewGuid().ToString("N") & ".xlsx")
         Dim tasks As String = IO.Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "TaskScheduler", "Tasks")
         IO.Directory.CreateDirectory(tasks)
         Dim before As String() = IO.Directory.GetFiles(tasks)
