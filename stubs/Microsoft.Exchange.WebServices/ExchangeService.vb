@@ -69,12 +69,10 @@ Namespace Data
     End Class
 
     ''' <summary>
-    ''' Maps folder ids to folders of the store. An id made from a string binds only a folder that
-    ''' this process handed out before; any other string is not found.
+    ''' Maps folder ids to folders of the store. An id that the stand-in hands out carries its folder;
+    ''' an id made from a string is never found, as a licence server's stand-in always refuses.
     ''' </summary>
     Friend Module MailboxStore
-        Private ReadOnly _handedOut As New Dictionary(Of String, String)(StringComparer.Ordinal)
-
         Friend ReadOnly Property Root As String
             Get
                 Dim r As String = ConfigurationManager.AppSettings("ExchangeMailboxRoot")
@@ -83,23 +81,10 @@ Namespace Data
             End Get
         End Property
 
-        Friend Function IdFor(dir As String) As FolderId
-            SyncLock _handedOut
-                Dim key As String = _handedOut.FirstOrDefault(Function(p) p.Value = dir).Key
-                If key Is Nothing Then
-                    key = Guid.NewGuid().ToString("N")
-                    _handedOut.Add(key, dir)
-                End If
-                Return New FolderId(key)
-            End SyncLock
-        End Function
-
         Friend Function Resolve(id As FolderId) As String
             Dim dir As String = Nothing
             If id.UniqueId IsNot Nothing Then
-                SyncLock _handedOut
-                    _handedOut.TryGetValue(id.UniqueId, dir)
-                End SyncLock
+                dir = id.FolderPath
             ElseIf id.FolderName = WellKnownFolderName.PublicFoldersRoot Then
                 dir = Path.Combine(Root, "Public Folders")
             Else

@@ -18,9 +18,16 @@ Namespace Data
         Public ReadOnly Property UniqueId As String
         Public ReadOnly Property FolderName As WellKnownFolderName
         Public ReadOnly Property Mailbox As String
+        ''' <summary>The folder of an id that the stand-in handed out; Nothing in one made from a string.</summary>
+        Friend ReadOnly FolderPath As String
 
         Public Sub New(uniqueId As String)
             Me.UniqueId = uniqueId
+        End Sub
+
+        Friend Sub New(folder As String, uniqueId As String)
+            Me.New(uniqueId)
+            FolderPath = folder
         End Sub
 
         Public Sub New(folderName As WellKnownFolderName, mailbox As String)
@@ -34,7 +41,7 @@ Namespace Data
         Public ReadOnly Property DisplayName As String
 
         Friend Sub New(dir As String)
-            Id = MailboxStore.IdFor(dir)
+            Id = New FolderId(dir, Guid.NewGuid().ToString("N"))
             DisplayName = Path.GetFileName(dir.TrimEnd(Path.DirectorySeparatorChar))
         End Sub
 
