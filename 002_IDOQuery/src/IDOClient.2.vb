@@ -561,7 +561,7 @@ Partial Public Class IDOClient
                 strMethodParameters = "<Parameters>"
                 For i As Integer = 0 To listInParameters.Count - 1
                     strMethodParameters += "<Parameter ByRef=""Y"">"
-                    strMethodParameters += System.Security.SecurityElement.Escape(listInParameters(i))
+                    strMethodParameters += listInParameters(i)
                     strMethodParameters += "</Parameter>"
                 Next
                 strMethodParameters += "</Parameters>"
@@ -582,12 +582,16 @@ Partial Public Class IDOClient
     ''' parameters in order and comes back holding the returned values at the same positions.
     ''' </summary>
     Public Overloads Function CallMethod(ByVal strIDOName As String, ByVal strMethodName As String, ByRef args As List(Of String)) As Object
-        Dim strMethodParameters As String = "<Parameters>" & String.Concat(args.Select(Function(a) "<Parameter>" & System.Security.SecurityElement.Escape(a) & "</Parameter>")) & "</Parameters>"
-        Dim returnObj As Object = Me.CallMethod(Me._sessionToken, strIDOName, strMethodName, strMethodParameters)
-        Dim xParameters As New System.Xml.XmlDocument
-        xParameters.LoadXml(strMethodParameters)
-        args = (From xmlParameterNode As System.Xml.XmlNode In xParameters.SelectNodes("Parameters/Parameter").Cast(Of System.Xml.XmlNode)() Select xmlParameterNode.InnerText).ToList()
-        Return returnObj
+        Dim sessionId As String = ""
+        Try
+            sessionId = Me.OpenSession(Me._sessionToken)
+            Dim methodParameterArr As String() = args.ToArray()
+            Me.CallMethodInternal(sessionId, strIDOName, strMethodName, methodParameterArr)
+            args = methodParameterArr.ToList()
+        Finally
+            Me.CloseSession(sessionId)
+        End Try
+        Return Nothing
     End Function
 
     Private Sub CallMethodInternal(ByVal sessionId As String, ByVal strIDOName As String, ByVal strMethodName As String, ByRef strMethodParameters As String())
