@@ -134,12 +134,15 @@ Public Class MainFormTests
                  Dim table = CType(Grid(f).DataSource, DataTable)
                  table.Rows(0)("Description") = "Edited " & item
                  table.Rows(1).Delete()
-                 Dim row = table.NewRow()
-                 row("Item") = item
-                 row("Description") = "New " & item
-                 row("UnitCost") = 1.5
-                 row("MatlType") = "P"
-                 table.Rows.Add(row)
+                 ' The new row is typed into the grid's last row, cell by cell, and left for the first row.
+                 Dim dgv = Grid(f), index As Integer = dgv.NewRowIndex
+                 For Each cell In {({"Item", item}), ({"Description", "New " & item}), ({"UnitCost", "1.5"}), ({"MatlType", "P"})}
+                     dgv.CurrentCell = dgv.Rows(index).Cells(cell(0))
+                     dgv.BeginEdit(True)
+                     dgv.EditingControl.Text = cell(1)
+                     dgv.EndEdit()
+                 Next
+                 dgv.CurrentCell = dgv.Rows(0).Cells("Item")
                  f.tsbSaveDataSet.Enabled = True
                  Return True
              End Function}).Concat(save).Concat({
