@@ -169,11 +169,11 @@ Public Class MainFormTests
              Function(f)
                  Dim dlg = Dialog(Of About)()
                  If dlg Is Nothing Then Return False
-                 about = dlg.Text
+                 about = dlg.Text & "|" & dlg.Controls("DescriptionLabel").Text
                  dlg.OK_Button.PerformClick()
                  Return True
              End Function)
-        Assert.Equal("About IDOQuery", about)
+        Assert.Equal("About IDOQuery|Queries an IDO of the IDO service into a grid, and saves the edits made there.", about)
     End Sub
 
 End Class
