@@ -52,9 +52,13 @@ Public Class IdoServer
     Public Shared Function RunWithVendorApi(ByVal port As Integer, ByVal body As CrossAppDomainDelegate) As String
         Dim file As String = IO.Path.GetTempFileName()
         Dim config As XDocument = XDocument.Load(AppDomain.CurrentDomain.SetupInformation.ConfigurationFile)
-        If config.Root.Element("appSettings") Is Nothing Then config.Root.AddFirst(<appSettings/>)
-        config.Root.Element("appSettings").Elements().Where(Function(a) a.@key = "SkyApiBaseUrl").Remove()
-        config.Root.Element("appSettings").Add(<add key="SkyApiBaseUrl" value=<%= "http://127.0.0.1:" & port & "/api" %>/>)
+        Dim settings As XElement = config.Root.Element("appSettings")
+        If settings Is Nothing Then
+            settings = <appSettings/>
+            config.Root.AddFirst(settings)
+        End If
+        settings.Elements().Where(Function(a) a.@key = "SkyApiBaseUrl").Remove()
+        settings.Add(<add key="SkyApiBaseUrl" value=<%= "http://127.0.0.1:" & port & "/api" %>/>)
         config.Save(file)
         Dim domain As AppDomain = AppDomain.CreateDomain("vendor api", Nothing, New AppDomainSetup With {.ApplicationBase = AppDomain.CurrentDomain.BaseDirectory, .ConfigurationFile = file})
         Try
