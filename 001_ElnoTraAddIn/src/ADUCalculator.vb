@@ -299,7 +299,7 @@ Public Class ADUCalculator
                         pisRow.Unit_cost = If(IsNumeric(ir("UnitCost")), CDec(ir("UnitCost")), 0)
                         ' Popularity is a row count taken over both history and demand, not a
                         ' quantity.
-                        pisRow.Total_data_points = Popularity(item)
+                        pisRow.Total_data_points = If(Popularity.ContainsKey(item), Popularity(item), 0)
                         ' The row must be filled before it is added. The history and forecast rows
                         ' it writes are read later by CreateResultsTable.
                         CalcBufferDataADO(data, pisRow)
@@ -488,11 +488,10 @@ Public Class ADUCalculator
 
 
             ' Calc buffer data
-            Dim betaADO As Decimal = CDec(Math.Pow(CDbl(pisr.Lead_time), SimBetaFactor))
-            ' The lead time is raised to the power of the same factor that then multiplies the
-            ' result, so safety stock = std × LeadTime^1.64 × 1.64 at 95 %. Example: std 2 and
-            ' lead time 4 give 4^1.64 ≈ 9.71 and safety stock ≈ 31.9. A lead time of zero makes
-            ' safety stock zero.
+            Dim betaADO As Decimal = CDec(Math.Sqrt(CDbl(pisr.Lead_time)))
+            ' The square root of the lead time is multiplied by the service-level factor, so
+            ' safety stock = std × √LeadTime × 1.64 at 95 %. Example: std 2 and lead time 4 give
+            ' √4 = 2 and safety stock ≈ 6.56. A lead time of zero makes safety stock zero.
             Dim ssafetyADO As Decimal = stdADO * betaADO * SimBetaFactor
             ' Example: ADU 2.24, lead time 10, days supply 20 and safety stock 30 give max supply
             ' 2.24 × 30 + 30 = 97.2 and trigger point 2.24 × 10 + 30 = 52.4.

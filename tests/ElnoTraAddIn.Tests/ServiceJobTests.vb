@@ -26,6 +26,14 @@ Public Class ServiceJobTests
         Assert.True(sheet.UsedRange.Rows.Count > 1)
         Assert.Equal("A-100", sheet.Cells(2, 1).Value2)
         Assert.Equal("####0.00#####", sheet.Cells(2, 3).NumberFormat)
+        ' Safety stock is the standard deviation times the square root of the lead time times 1.64 (95 %).
+        Dim headers As New List(Of Object)
+        For c As Integer = 1 To 68
+            headers.Add(sheet.Cells(1, c).Value2)
+        Next
+        Dim value As Func(Of String, Double) = Function(caption) CDbl(sheet.Cells(2, headers.IndexOf(caption) + 1).Value2)
+        Assert.True(value("Std Dev") > 0 AndAlso value("Lead Time") > 1)
+        Assert.InRange(value("Safety Stock"), value("Std Dev") * Math.Sqrt(value("Lead Time")) * 1.64 - 0.05, value("Std Dev") * Math.Sqrt(value("Lead Time")) * 1.64 + 0.05)
     End Sub
 
     <Fact>
