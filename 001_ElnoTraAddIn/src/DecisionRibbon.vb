@@ -46,6 +46,7 @@ Partial Public Class DecisionRibbon
         Call ThreadPool.QueueUserWorkItem(New WaitCallback(AddressOf LoadCsiStrings))
 
         'Timer is slow due to Registry lookup
+        _uiContext = If(SynchronizationContext.Current, New System.Windows.Forms.WindowsFormsSynchronizationContext())
         _keyCheckTimer = New System.Timers.Timer(1000)
         ' System.Timers.Timer raises Elapsed on a thread-pool thread. With the default AutoReset
         ' it fires every 1000 ms, rereading the license key each time.
@@ -75,12 +76,14 @@ Partial Public Class DecisionRibbon
     ''' to it.
     ''' </summary>
     Private WithEvents _keyCheckTimer As System.Timers.Timer = Nothing
+    Private _uiContext As SynchronizationContext = Nothing
     ''' <summary>
     ''' Refreshes the About tooltip so it picks up a license key that appears or changes after the
     ''' ribbon has loaded.
     ''' </summary>
     Private Sub KeyCheckTimer_Elapsed(sender As Object, e As ElapsedEventArgs)
-        AboutButton.SuperTip = ElnoTraDescription
+        Dim description As String = ElnoTraDescription
+        _uiContext.Post(Sub(state) AboutButton.SuperTip = description, Nothing)
     End Sub
 
     Private Sub AboutButton_Click(ByVal sender As System.Object, ByVal e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles AboutButton.Click
@@ -494,7 +497,7 @@ Partial Public Class DecisionRibbon
 
                 With configWorksheet.Cells(5, 19).AddComment(Text:="Secondary Table Props" & vbCrLf & vbCrLf & "For initial FILTERSELECT only." & vbCrLf & vbCrLf & "Many IDOs join to other tables and have properties on those tables. This can make the total properties large. Use with caution.")
                     .Shape.TextFrame.Characters.Font.Bold = False
-                    .Shape.TextFrame.Characters(1, 20).Font.Bold = True
+                    .Shape.TextFrame.Characters(1, 21).Font.Bold = True
                     .Shape.Width = 300
                     .Shape.Height = 300
                 End With
@@ -515,28 +518,28 @@ Partial Public Class DecisionRibbon
 
                 With configWorksheet.Cells(5, 22).AddComment(Text:="NULL Props" & vbCrLf & vbCrLf & "A list of field names that exist in the data tab. These are not required to be valid IDO property names. The value for each row will be set to " & ControlChars.Quote & "NULL" & ControlChars.Quote & " and will not be included in the IDO query.")
                     .Shape.TextFrame.Characters.Font.Bold = False
-                    .Shape.TextFrame.Characters(1, 9).Font.Bold = True
+                    .Shape.TextFrame.Characters(1, 10).Font.Bold = True
                     .Shape.Width = 300
                     .Shape.Height = 300
                 End With
 
                 With configWorksheet.Cells(5, 23).AddComment(Text:="Exclude Props" & vbCrLf & vbCrLf & "A list of field names that exist in the data tab. These are not required to be valid IDO property names. The value for each row will remain unchanged and the field will be excluded from the IDO query.")
                     .Shape.TextFrame.Characters.Font.Bold = False
-                    .Shape.TextFrame.Characters(1, 9).Font.Bold = True
+                    .Shape.TextFrame.Characters(1, 13).Font.Bold = True
                     .Shape.Width = 300
                     .Shape.Height = 300
                 End With
 
                 With configWorksheet.Cells(5, 24).AddComment(Text:="Select As String" & vbCrLf & vbCrLf & "X = True" & vbCrLf & vbCrLf & "Applies only to FILTERSELECT. Dates and numbers will be downloaded as text. These will display nicely in Excel without extra formatting. However, they cannot be used in formulas.")
                     .Shape.TextFrame.Characters.Font.Bold = False
-                    .Shape.TextFrame.Characters(1, 9).Font.Bold = True
+                    .Shape.TextFrame.Characters(1, 16).Font.Bold = True
                     .Shape.Width = 300
                     .Shape.Height = 300
                 End With
 
                 With configWorksheet.Cells(5, 25).AddComment(Text:="Snapshot Local Directory" & vbCrLf & vbCrLf & "A copy of this file will be saved to a local folder location indicated. The file name will be appended with DateTime. The file will contain all of the sheets from this file except for ConfigInfo (this sheet). Data tabs can optionally be hidden using Hide Sheet." & vbCrLf & vbCrLf & "If multiple folders are listed below, this entire workbook will be copied to all of those locations." & vbCrLf & vbCrLf & "You must have Read/Write permissions to this file location." & vbCrLf & vbCrLf & "BLANK: No copy.")
                     .Shape.TextFrame.Characters.Font.Bold = False
-                    .Shape.TextFrame.Characters(1, 23).Font.Bold = True
+                    .Shape.TextFrame.Characters(1, 24).Font.Bold = True
                     .Shape.Width = 300
                     .Shape.Height = 300
                 End With
