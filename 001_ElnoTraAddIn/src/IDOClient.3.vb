@@ -96,8 +96,7 @@ Partial Public Class IDOClient
         Dim req As HttpWebRequest = Nothing
         Dim response As GetConfigurationsResponse = Nothing
         Try
-            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Ssl3 Or
-                                                              SecurityProtocolType.Tls Or
+            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Tls Or
                                                               SecurityProtocolType.Tls11 Or
                                                               SecurityProtocolType.Tls12), SecurityProtocolType)
             ServicePointManager.ServerCertificateValidationCallback = Function(se, cert, chain, sslerror) sslerror = SslPolicyErrors.None
@@ -157,8 +156,7 @@ Partial Public Class IDOClient
         Dim req As HttpWebRequest = Nothing
         Dim response As GetConfigurationsResponse = Nothing
         Try
-            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Ssl3 Or
-                                                          SecurityProtocolType.Tls Or
+            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Tls Or
                                                           SecurityProtocolType.Tls11 Or
                                                           SecurityProtocolType.Tls12), SecurityProtocolType)
             ServicePointManager.ServerCertificateValidationCallback = Function(se, cert, chain, sslerror) sslerror = SslPolicyErrors.None
@@ -218,8 +216,7 @@ Partial Public Class IDOClient
         Dim req As HttpWebRequest = Nothing
         Dim outstring As String = ""
         Try
-            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Ssl3 Or
-                                                          SecurityProtocolType.Tls Or
+            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Tls Or
                                                           SecurityProtocolType.Tls11 Or
                                                           SecurityProtocolType.Tls12), SecurityProtocolType)
             ServicePointManager.ServerCertificateValidationCallback = Function(se, cert, chain, sslerror) sslerror = SslPolicyErrors.None
