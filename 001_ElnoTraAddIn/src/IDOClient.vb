@@ -773,7 +773,7 @@ Partial Public Class IDOClient
                         nestedUpdate.ItemList.Items = New List(Of UpdateCollectionRequestDataItem)
 
                         For recordCount3 = 0 To dra.Length - 1
-                            nestedUpdateItem = CreateUpdateRequestItem(dra(0).Table, recordCount3)
+                            nestedUpdateItem = CreateUpdateRequestItem(dra(0).Table, dra(0).Table.Rows.IndexOf(dra(recordCount3)))
                             nestedUpdate.ItemList.Items.Add(nestedUpdateItem)
                         Next
 
