@@ -470,7 +470,7 @@ Partial Public Class IDOClient
                                     row(col) = CDec(val)
                                 End If
 
-                            Case "int32"
+                            Case "Int32"
                                 If IsNumeric(val) Then
                                     row(col) = CDec(val)
                                 End If
