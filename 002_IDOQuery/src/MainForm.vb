@@ -26,7 +26,7 @@ Public Class MainForm
         Try
             '900MB, large enough for any SSClassic query IMO
             Dim maxRecvSize As Integer = 900000000
-            Dim binding As New BasicHttpBinding()
+            Dim binding As New BasicHttpBinding(If(_runtimeUrl.Contains("https://"), BasicHttpSecurityMode.Transport, BasicHttpSecurityMode.None))
 
             binding.Name = "IDOWebServiceSoap"
             binding.MaxReceivedMessageSize = maxRecvSize
@@ -38,11 +38,15 @@ Public Class MainForm
             binding.ReceiveTimeout = TimeSpan.FromSeconds(169)
 
             Dim client As New IDOClient(binding, New EndpointAddress(_runtimeUrl))
-            Dim token As String = client.CreateSessionToken(_username, _password, _config)
+            Try
+                Dim token As String = client.CreateSessionToken(_username, _password, _config)
 
-            Dim ds As DataSet = client.LoadDataSet(token, _settings.IdoName, _settings.IdoProperties, _settings.IdoFilter, _settings.IdoSort, String.Empty, _settings.IdoRecordCap)
+                Dim ds As DataSet = client.LoadDataSet(token, _settings.IdoName, _settings.IdoProperties, _settings.IdoFilter, _settings.IdoSort, String.Empty, _settings.IdoRecordCap)
 
-            Return ds.Tables(0)
+                Return ds.Tables(0)
+            Finally
+                CloseClient(client)
+            End Try
         Catch ex As Exception
             Throw ex
         End Try
@@ -90,14 +94,18 @@ Public Class MainForm
             binding.ReceiveTimeout = TimeSpan.FromSeconds(169)
 
             Dim client As New IDOClient(binding, New EndpointAddress(_runtimeUrl))
-            Dim token As String = client.CreateSessionToken(_username, _password, _config)
+            Try
+                Dim token As String = client.CreateSessionToken(_username, _password, _config)
 
-            Dim tmpDs As New DataSet(ido.TableName)
-            tmpDs.Tables.Add(ido)
+                Dim tmpDs As New DataSet(ido.TableName)
+                tmpDs.Tables.Add(ido)
 
-            client.SaveDataSet(token, tmpDs, True, String.Empty, String.Empty, String.Empty)
+                client.SaveDataSet(token, tmpDs, True, String.Empty, String.Empty, String.Empty)
 
-            Return tmpDs.Tables(0)
+                Return tmpDs.Tables(0)
+            Finally
+                CloseClient(client)
+            End Try
         Catch ex As Exception
             Throw ex
         End Try
@@ -128,13 +136,29 @@ Public Class MainForm
             binding.ReceiveTimeout = TimeSpan.FromSeconds(169)
 
             Dim client As New IDOClient(binding, New EndpointAddress(_runtimeUrl))
-            client.DiscardIdoCache(_config)
+            Try
+                client.DiscardIdoCache(_config)
+            Finally
+                CloseClient(client)
+            End Try
 
             Return True
         Catch ex As Exception
             Throw ex
         End Try
     End Function
+
+    Private Shared Sub CloseClient(client As IDOClient)
+        Try
+            If client.State = CommunicationState.Faulted Then
+                client.Abort()
+            Else
+                client.Close()
+            End If
+        Catch
+            client.Abort()
+        End Try
+    End Sub
 
     Private Sub Main_UserDeletedRow(sender As Object, e As DataGridViewRowEventArgs) Handles dgvMain.UserDeletedRow
         tsbSaveDataSet.Enabled = True
@@ -202,18 +226,19 @@ Public Class MainForm
             _settings.IdoSort = QuerySettings.IdoSort
             _settings.IdoRecordCap = QuerySettings.IdoRecordCap
 
-            Dim EditSettings As New EditSettings(_settings)
-            If EditSettings.ShowDialog() = DialogResult.OK Then
-                _settings = EditSettings.Settings
+            Using EditSettings As New EditSettings(_settings)
+                If EditSettings.ShowDialog() = DialogResult.OK Then
+                    _settings = EditSettings.Settings
 
-                QuerySettings.IdoName = _settings.IdoName
-                QuerySettings.IdoProperties = _settings.IdoProperties
-                QuerySettings.IdoFilter = _settings.IdoFilter
-                QuerySettings.IdoSort = _settings.IdoSort
-                QuerySettings.IdoRecordCap = _settings.IdoRecordCap
-            Else
-                Return
-            End If
+                    QuerySettings.IdoName = _settings.IdoName
+                    QuerySettings.IdoProperties = _settings.IdoProperties
+                    QuerySettings.IdoFilter = _settings.IdoFilter
+                    QuerySettings.IdoSort = _settings.IdoSort
+                    QuerySettings.IdoRecordCap = _settings.IdoRecordCap
+                Else
+                    Return
+                End If
+            End Using
 
             Try
                 tspbBusy.Visible = True
