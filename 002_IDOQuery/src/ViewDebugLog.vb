@@ -23,6 +23,12 @@ Public Class ViewDebugLog
 
     End Sub
 
+    Private Sub ViewDebugLog_FormClosed(sender As Object, e As FormClosedEventArgs) Handles MyBase.FormClosed
+
+        RemoveHandler _log.Changed, AddressOf DebugLog_Changed
+
+    End Sub
+
     Private Sub DebugLog_Changed(sender As Object, e As DebugLogEventArgs)
 
         Try
