@@ -323,7 +323,7 @@ setprop:
                                 Case IDODataType.Date
                                     If IsDate(v) Then
                                         Dim datev As Date = CDate(v)
-                                        v = datev.ToString("yyyyMMdd HH:mm:ss.fff")
+                                        v = datev.ToString("yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                                     End If
                                 Case IDODataType.Decimal
                                     If IsNumeric(v) Then
