@@ -275,7 +275,7 @@ Partial Public Class IDOClient
                                 If IsNumeric(stValue) Then dr(stField) = CInt(stValue)
                             Case "DateTime"
                                 Try
-                                    Dim dt1 As DateTime = CDate(DateTime.ParseExact(stValue, "yyyyMMdd HH:mm:ss.fff", System.Globalization.CultureInfo.CurrentCulture))
+                                    Dim dt1 As DateTime = CDate(DateTime.ParseExact(stValue, "yyyyMMdd HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture))
                                     dr(stField) = dt1
                                 Catch
 
@@ -449,7 +449,7 @@ Partial Public Class IDOClient
                 log &= "Cookie: " & String.Join("; ", cookies.ToArray) & vbCrLf
             End If
 
-            Dim bytes As Byte() = Encoding.ASCII.GetBytes(requestPayload)
+            Dim bytes As Byte() = Encoding.UTF8.GetBytes(requestPayload)
             Using requestStream As Stream = request.GetRequestStream()
                 requestStream.Write(bytes, 0, bytes.Length)
             End Using
@@ -485,6 +485,9 @@ Partial Public Class IDOClient
         Catch ex As Exception
             log &= ex.Message & vbCrLf
             log &= vbCrLf
+            If _heartbeat IsNot Nothing Then
+                _heartbeat.Enabled = True
+            End If
             Throw ex
         End Try
     End Function
