@@ -358,7 +358,7 @@ Partial Public Class IDOClient
             End If
 
             If includeSecondary Then
-                ds.Merge(Load("IdoProperties", "PropertyName", "PropertyType = 0 AND ColumnTableAlias <> '" & safeType & "'", "PropertyName", 0))
+                ds.Merge(Load("IdoProperties", "PropertyName", "PropertyType = 0 AND ColumnTableAlias <> '" & safeType & "' AND CollectionName = '" & Replace(collection, "'", "''") & "'", "PropertyName", 0))
             End If
 
             Dim names As New List(Of String)
@@ -495,12 +495,13 @@ Partial Public Class IDOClient
                 Dim bookmark As String = ""
                 Dim moreRecords As Boolean = False
 
-                ' Pages are fetched 1000 at a time. LoadInternal updates bookmark and
+                ' Pages are fetched up to 1000 at a time. LoadInternal updates bookmark and
                 ' moreRecords by reference, so each NEXT call continues from the bookmark the
                 ' previous call left.
                 dt = LoadInternal(collection, pset, filter, sort, clm, args, 1000, "FIRST", bookmark, moreRecords)
-                While moreRecords
-                    Dim moreDt As DataTable = LoadInternal(collection, pset, filter, sort, clm, args, 1000, "NEXT", bookmark, moreRecords)
+                While moreRecords AndAlso (recordcap = 0 OrElse dt.Rows.Count < recordcap)
+                    Dim pageSize As Integer = If(recordcap > 0, Math.Min(1000, recordcap - dt.Rows.Count), 1000)
+                    Dim moreDt As DataTable = LoadInternal(collection, pset, filter, sort, clm, args, pageSize, "NEXT", bookmark, moreRecords)
                     ' Every page is requested with the same property list, so the pages share
                     ' one schema and Merge appends their rows to the first table.
                     dt.Merge(moreDt)
