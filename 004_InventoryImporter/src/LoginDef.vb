@@ -49,7 +49,7 @@ Public Class LoginDef
             For Each p As String In params
                 ' The name is matched case-insensitively. When it repeats, the last non-empty
                 ' value wins, so "configgroup=A&configgroup=B" gives B.
-                If p.ToLower.StartsWith("configgroup") Then
+                If p.ToLower.StartsWith("configgroup=") Then
                     Dim value As String = p.Split("="c)(1)
                     If Not String.IsNullOrEmpty(value) Then
                         Me.ConfigGroup = value
