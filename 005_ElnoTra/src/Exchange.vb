@@ -386,7 +386,7 @@ Public Class Exchange
             foundCerts = store.Certificates.Find(X509FindType.FindBySubjectName, certName, False)
 
             If foundCerts.Count = 0 Then
-                Return Nothing
+                foundCert = Nothing
             Else
                 foundCert = foundCerts.Item(0)
             End If
