@@ -67,6 +67,7 @@ Partial Public Class MainForm
                         End If
                     End If
                 Next
+                If startConfigRow = 0 Then Throw New Exception("No cell labelled 'Sheet Name' was found in column B.")
             Catch ex As Exception
                 If Not _IsCmd Then ShowMsgBox("Error finding Config table column label that starts with 'Sheet Name'" & vbCrLf & ex.Message)
                 GoTo SaveAndExit
@@ -645,11 +646,11 @@ Partial Public Class MainForm
                             End If
                             Dim ColList As String = ","
                             Dim propsEndCol As Integer = 0
-                            Dim filterColNum As Integer = 0
-                            Dim itmitemCol As Integer = 0
+                            Dim filterColNum As Integer = -1
+                            Dim itmitemCol As Integer = -1
                             Dim jobCol As Integer = 0
-                            Dim wcCol As Integer = 0
-                            Dim operNumCol As Integer = 0
+                            Dim wcCol As Integer = -1
+                            Dim operNumCol As Integer = -1
                             Dim runBasisLbrCol As Integer = -1
                             Dim runLbrHoursCol As Integer = -1
                             Dim runBasisMchCol As Integer = -1
@@ -722,9 +723,9 @@ Partial Public Class MainForm
                                                 badProps = colName & " was not a system IDO property.  DataType is set to String Length 100." & vbTab & Date.UtcNow.ToString
                                                 WriteToStatLog(FileName, SLConfig, IDO, badProps)
                                             End If
-                                            If (colDataType = "NumSortedString" OrElse colDataType = "String") AndAlso ",CoNum,PoNum,Job,CustNum,VendNum,".IndexOf("," & colName & ",") = 0 Then
+                                            If (colDataType = "NumSortedString" OrElse colDataType = "String") AndAlso ",CoNum,PoNum,Job,CustNum,VendNum,".IndexOf("," & colName & ",") = -1 Then
                                                 For checkRow As Integer = StartRow To EndRow
-                                                    If ws.Cells.Item(checkRow, iCol).Value.ToString.Length > maxLen And ws.Cells.Item(checkRow, iCol).Value.ToString <> "NULL" Then
+                                                    If Not IsNothing(ws.Cells.Item(checkRow, iCol).Value) AndAlso ws.Cells.Item(checkRow, iCol).Value.ToString.Length > maxLen AndAlso ws.Cells.Item(checkRow, iCol).Value.ToString <> "NULL" Then
                                                         badProps = badProps & "Row " & (checkRow + 1).ToString & " Col " & iCol.ToString & " exceeds " & maxLen.ToString & " char length for property " & colName & "." & vbCrLf
                                                     End If
                                                 Next
@@ -897,6 +898,7 @@ Partial Public Class MainForm
                                 If effectDateCol = -1 Then missingProps &= vbTab & "EffectDate,"
                                 If obsDateCol = -1 Then missingProps &= vbTab & "ObsDate,"
                                 If itmitemCol = -1 Then missingProps &= vbTab & "ItmItem,"
+                                If wcCol = -1 Then missingProps &= vbTab & "Wc,"
                                 If jobTypeCol = -1 Then missingProps &= vbTab & "JobType,"
                                 If jshFinishHrsCol = -1 Then missingProps &= vbTab & "JshFinishHrs,"
                                 If jshWhenRuleCol = -1 Then missingProps &= vbTab & "JshWhenRule,"
@@ -1220,14 +1222,17 @@ Partial Public Class MainForm
                                                 If outputDs.Tables(0).Rows.Count > 0 Then
                                                     Dim sde As String = ""
                                                     For Each orDR In outputDs.Tables(0).Rows
-                                                        ' Loaded columns are addressed by sheet column
-                                                        ' position. This assumes the fetched columns come
-                                                        ' back in the same order as the sheet's property
-                                                        ' columns.
+                                                        ' Loaded columns are addressed by property name.
+                                                        ' Lengths are addressed by the column's position
+                                                        ' among the sheet columns not in the null or
+                                                        ' exclude settings.
+                                                        Dim lenIdx As Integer = -1
                                                         For iCol = 0 To propsEndCol
                                                             Dim equivDataType As String
                                                             Dim propName As String = ws.Cells.Item(0, iCol).Value.ToString
-                                                            If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False Then
+                                                            Dim dsCol As Integer = outputDs.Tables(0).Columns.IndexOf(propName)
+                                                            If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False Then lenIdx += 1
+                                                            If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False AndAlso dsCol > -1 Then
                                                                 equivDataType = ""
                                                                 If Not IsDBNull(ws.Cells.Item(sheetRow, iCol).Value) AndAlso Not (ws.Cells.Item(sheetRow, iCol).Value Is Nothing) Then
                                                                     If IsNumeric(ws.Cells.Item(sheetRow, iCol).Value) Then
@@ -1244,30 +1249,25 @@ Partial Public Class MainForm
                                                                 If propName.ToLower.Contains("uf_") Then
                                                                     sde = sde & propName & ":System.Data.DataColumn:System.String" & vbCrLf
                                                                 Else
-                                                                    sde = sde & propName & ":" & outputDs.Tables(0).Columns.Item(iCol).GetType.ToString & ":" & orDR.Item(iCol).GetType.ToString & vbCrLf
+                                                                    sde = sde & propName & ":" & outputDs.Tables(0).Columns.Item(dsCol).GetType.ToString & ":" & orDR.Item(dsCol).GetType.ToString & vbCrLf
                                                                 End If
 
                                                                 ' The text NULL clears string columns and leaves
                                                                 ' date columns untouched. Any other value is written
                                                                 ' only when its text differs from the loaded value.
-                                                                If equivDataType.Trim.ToUpper = "NULL" And orDR.Item(iCol).GetType.ToString.Contains("String") Then
-                                                                    orDR.Item(iCol) = DBNull.Value
-                                                                ElseIf equivDataType.Trim.ToUpper = "NULL" And orDR.Item(iCol).GetType.ToString.Contains("Date") Then
+                                                                If equivDataType.Trim.ToUpper = "NULL" And orDR.Item(dsCol).GetType.ToString.Contains("String") Then
+                                                                    orDR.Item(dsCol) = DBNull.Value
+                                                                ElseIf equivDataType.Trim.ToUpper = "NULL" And orDR.Item(dsCol).GetType.ToString.Contains("Date") Then
                                                                     'Dates are left unchanged
-                                                                ElseIf equivDataType > "" And equivDataType <> orDR.Item(iCol).ToString Then
+                                                                ElseIf equivDataType > "" And equivDataType <> orDR.Item(dsCol).ToString Then
                                                                     ' When a numeric length is known, the text is cut to
                                                                     ' that length and stored as typed; with length 7,
                                                                     ' "ABCDEFGHIJ" becomes "ABCDEFG". Without a length,
-                                                                    ' or for Guid columns, quotes are doubled, <~>
-                                                                    ' becomes '', and &, > and < are entity-escaped
-                                                                    ' before storing.
-                                                                    If LengthArr.Length > iCol AndAlso LengthArr(iCol) IsNot Nothing AndAlso Not orDR.Item(iCol).GetType.ToString.Contains("Guid") AndAlso IsNumeric(LengthArr(iCol).ToString) Then
-                                                                        orDR.Item(iCol) = Mid(equivDataType, 1, CInt(LengthArr(iCol)))
+                                                                    ' or for Guid columns, the text is stored as typed.
+                                                                    If LengthArr.Length > lenIdx AndAlso LengthArr(lenIdx) IsNot Nothing AndAlso Not orDR.Item(dsCol).GetType.ToString.Contains("Guid") AndAlso IsNumeric(LengthArr(lenIdx).ToString) Then
+                                                                        orDR.Item(dsCol) = Mid(equivDataType, 1, CInt(LengthArr(lenIdx)))
                                                                     Else
-                                                                        equivDataType = equivDataType.Replace("'", "''")
-                                                                        equivDataType = equivDataType.Replace("<~>", "''")
-                                                                        equivDataType = equivDataType.Replace("&", "&amp;").Replace(">", "&gt;").Replace("<", "&lt;")
-                                                                        orDR.Item(iCol) = equivDataType
+                                                                        orDR.Item(dsCol) = equivDataType
                                                                     End If
                                                                 End If
                                                             End If
@@ -1587,7 +1587,7 @@ Partial Public Class MainForm
                                                                             Dim errs As String = ""
                                                                             If ex1.Message.Contains("position") Then
                                                                                 Dim idx1 As Integer = CInt(ex1.Message.Substring(ex1.Message.IndexOf("position ") + 9).Replace(".", "").Trim) - 172
-                                                                                errs = "Error characters start here ->" & mssg.Substring(idx1)
+                                                                                If idx1 >= 0 AndAlso idx1 <= mssg.Length Then errs = "Error characters start here ->" & mssg.Substring(idx1)
                                                                             End If
                                                                             DisplayOrLogErrorMessage(False, FileName, SLConfig, IDO, (sheetRow + 1).ToString & vbTab & mssg & vbTab & errs & vbTab & "IDO Returned error message:" & ex1.Message & vbTab & Date.UtcNow.ToString)
                                                                         End Try
@@ -1681,7 +1681,7 @@ Partial Public Class MainForm
                                                             Select Case ColTypeArr(iCol).ToString
                                                                 Case "Byte" : idoDR.Item(propName) = CByte(tmpStr)
                                                                 Case "Decimal" : idoDR.Item(propName) = CDec(tmpStr)
-                                                                Case "Float" : idoDR.Item(propName) = CLng(tmpStr)
+                                                                Case "Float" : idoDR.Item(propName) = CDbl(tmpStr)
                                                                 Case "Short Integer" : idoDR.Item(propName) = CShort(tmpStr)
                                                                 Case "Integer" : idoDR.Item(propName) = CInt(tmpStr)
                                                                 Case "Date" : idoDR.Item(propName) = CDate(tmpStr)
@@ -2046,7 +2046,7 @@ Partial Public Class MainForm
                                         Dim errs As String = ""
                                         If ex.Message.Contains("position") Then
                                             Dim idx1 As Integer = CInt(ex.Message.Substring(ex.Message.IndexOf("position ") + 9).Replace(".", "").Trim)
-                                            errs = "Error characters start here ->" & mssg.Substring(idx1)
+                                            If idx1 >= 0 AndAlso idx1 <= mssg.Length Then errs = "Error characters start here ->" & mssg.Substring(idx1)
                                         End If
                                         DisplayOrLogErrorMessage(False, FileName, SLConfig, IDO, (sheetRow + 1).ToString & vbTab & mssg & vbTab & errs & vbTab & "IDO Returned error message:" & ex.Message & vbTab & Date.UtcNow.ToString)
                                     End Try

@@ -18,7 +18,11 @@ Public Class RunTests
         Using book As New Book(".xlsx")
             book.Row(_server.Url, "Items", "SELECT", "SLItems", "RecordCap", "1", "StartRow", "3", "EndRow", "5")
             book.Sheet("Items", {"Item", "Description", "UnitCost", "Filter"}, New String() {}, {Nothing, Nothing, Nothing, "Item = 'A-300'"}, New String() {}, {Nothing, Nothing, Nothing, "Item = 'B-100'"})
+            ' A sheet without a Filter column has no filter on any row.
+            book.Row(_server.Url, "NoFilter", "SELECT", "SLItems", "RecordCap", "1", "StartRow", "3", "EndRow", "3")
+            book.Sheet("NoFilter", {"Item", "Description"}, New String() {}, {"A-300", Nothing})
             book.RunUnattended()
+            Assert.Contains("Filter Column Row:3 is blank", book.Log("DEMO", "SLItems", "Stat"))
             Assert.Equal("Gear housing", book.Cell("Items", 2, 1))
             Assert.Equal("", book.Cell("Items", 3, 1))
             Assert.Equal("185", book.Cell("Items", 4, 2))
