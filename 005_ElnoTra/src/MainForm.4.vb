@@ -18,10 +18,10 @@ Partial Public Class MainForm
         Public Overloads Function Equals(ByVal other As ArchiveDefinition) As Boolean Implements IEquatable(Of ArchiveDefinition).Equals
             Return OutputDirectory.Trim.ToLower = other.OutputDirectory.Trim.ToLower AndAlso
                 Username.Trim.ToLower = other.Username.Trim.ToLower AndAlso
-                Password.Trim.ToLower = other.Password.Trim.ToLower AndAlso
+                Password.Trim = other.Password.Trim AndAlso
                 ClientId.Trim.ToLower = other.ClientId.Trim.ToLower AndAlso
                 TenantId.Trim.ToLower = other.TenantId.Trim.ToLower AndAlso
-                Secret.Trim.ToLower = other.Secret.Trim.ToLower AndAlso
+                Secret.Trim = other.Secret.Trim AndAlso
                 ExportAsPdf = other.ExportAsPdf
         End Function
     End Class
