@@ -176,7 +176,7 @@ Partial Public Class MainForm
         GemBox.Spreadsheet.SpreadsheetInfo.SetLicense("YOUR-GEMBOX-LICENSE-KEY")
 
         With My.Application.Info.Version
-            _Version = .Major & "." & .Build & "." & .Revision
+            _Version = .Major & "." & .Minor & "." & .Build & "." & .Revision
         End With
         ' The designer sets Marquee, which ignores Value; Blocks is needed for the bars to show
         ' actual progress.
