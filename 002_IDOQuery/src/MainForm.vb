@@ -76,7 +76,7 @@ Public Class MainForm
             Dim binding As BasicHttpBinding = Nothing
 
             If _runtimeUrl.Contains("https://") Then
-                ServicePointManager.SecurityProtocol = (SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12)
+                ServicePointManager.SecurityProtocol = (SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12)
                 ServicePointManager.ServerCertificateValidationCallback = Function(se As Object, cert As X509Certificate, chain As X509Chain, sslerror As SslPolicyErrors) sslerror = SslPolicyErrors.None
                 binding = New BasicHttpBinding(BasicHttpSecurityMode.Transport)
             Else
@@ -118,7 +118,7 @@ Public Class MainForm
             Dim binding As BasicHttpBinding = Nothing
 
             If _runtimeUrl.Contains("https://") Then
-                ServicePointManager.SecurityProtocol = (SecurityProtocolType.Ssl3 Or SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12)
+                ServicePointManager.SecurityProtocol = (SecurityProtocolType.Tls Or SecurityProtocolType.Tls11 Or SecurityProtocolType.Tls12)
                 ServicePointManager.ServerCertificateValidationCallback = Function(se As Object, cert As X509Certificate, chain As X509Chain, sslerror As SslPolicyErrors) sslerror = SslPolicyErrors.None
                 binding = New BasicHttpBinding(BasicHttpSecurityMode.Transport)
             Else
