@@ -114,7 +114,7 @@ Partial Public Class IDOClient
                         ' The text is parsed back by CDate under the current culture and rewritten
                         ' as an eight-digit date, a space and a 24-hour time with milliseconds,
                         ' the format Fill and the response handling parse.
-                        value = CDate(value).ToString("yyyyMMdd HH:mm:ss.fff")
+                        value = CDate(value).ToString("yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                     End If
 
                     'add value to property and add to item
@@ -182,7 +182,7 @@ Partial Public Class IDOClient
                             dateValue = Nothing
                             ' Date text in another format leaves the column's previous value in
                             ' place.
-                            If Date.TryParseExact(strValue, "yyyyMMdd HH:mm:ss.fff", CultureInfo.CurrentCulture, DateTimeStyles.None, dateValue) = True Then
+                            If Date.TryParseExact(strValue, "yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture, DateTimeStyles.None, dateValue) = True Then
                                 table.Rows(i)(itemProperty.Name) = dateValue
                             End If
 
@@ -350,7 +350,7 @@ Partial Public Class IDOClient
                                     dateValue = DateTime.MinValue
                                     ' Date text in another format is skipped and the column stays
                                     ' at its default instead of failing the load.
-                                    If Date.TryParseExact(colValue, "yyyyMMdd HH:mm:ss.fff", CultureInfo.CurrentCulture, DateTimeStyles.None, dateValue) = True Then
+                                    If Date.TryParseExact(colValue, "yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture, DateTimeStyles.None, dateValue) = True Then
                                         row(colName) = dateValue
                                     End If
 
@@ -622,7 +622,7 @@ Partial Public Class IDOClient
                                 ' The text is parsed back with CDate under the current culture and
                                 ' resent as an eight-digit date, a space and a 24-hour time with
                                 ' milliseconds, the same format the response is parsed with below.
-                                value = CDate(value).ToString("yyyyMMdd HH:mm:ss.fff")
+                                value = CDate(value).ToString("yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                             End If
 
                             'add value to property and add to item
@@ -701,7 +701,7 @@ Partial Public Class IDOClient
                                     dateValue = Nothing
                                     ' Date text in another format leaves the column's value
                                     ' unchanged.
-                                    If Date.TryParseExact(value, "yyyyMMdd HH:mm:ss.fff", CultureInfo.CurrentCulture, DateTimeStyles.None, dateValue) = True Then
+                                    If Date.TryParseExact(value, "yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture, DateTimeStyles.None, dateValue) = True Then
                                         updateDataTable.Rows(i)(responseProperty.Name) = dateValue
                                     End If
 

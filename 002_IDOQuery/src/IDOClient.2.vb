@@ -380,7 +380,7 @@ Partial Public Class IDOClient
                             If IsDate(value) Then
                                 ' Pattern is four-digit year, month, day, a space, then 24-hour
                                 ' time with milliseconds. The read-back parses the same pattern.
-                                value = CDate(value).ToString("yyyyMMdd HH:mm:ss.fff")
+                                value = CDate(value).ToString("yyyyMMdd HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
                             Else
                                 value = Nothing
                             End If
@@ -450,7 +450,7 @@ Partial Public Class IDOClient
                             Try
                                 ' Only the exact send pattern parses. Anything else throws here,
                                 ' is swallowed, and leaves the old value.
-                                Dim dtValue As System.DateTime = System.DateTime.ParseExact(propValue.ToString(), "yyyyMMdd HH:mm:ss.fff", System.Globalization.CultureInfo.CurrentCulture)
+                                Dim dtValue As System.DateTime = System.DateTime.ParseExact(propValue.ToString(), "yyyyMMdd HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
                                 Dim strValue As String = dtValue.ToString("yyyy-MM-dd HH:mm:ss.fff")
                                 changedRow(propName) = dtValue
                             Catch ex As Exception

@@ -459,7 +459,7 @@ Partial Public Class IDOClient
                                 Try
                                     ' A value not in this exact format is skipped and leaves the
                                     ' field DBNull instead of failing the load.
-                                    Dim p As DateTime = DateTime.ParseExact(val, "yyyyMMdd HH:mm:ss.fff", CultureInfo.CurrentCulture)
+                                    Dim p As DateTime = DateTime.ParseExact(val, "yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                                     row(col) = p
                                 Catch ex As Exception
                                 End Try

@@ -87,7 +87,7 @@ Partial Public Class IDOClient
                         Case IDODataType.Date
                             ' Dates go out as "yyyyMMdd HH:mm:ss.fff", the same pattern the
                             ' response parser expects.
-                            If IsDate(v) Then v = CDate(v).ToString("yyyyMMdd HH:mm:ss.fff")
+                            If IsDate(v) Then v = CDate(v).ToString("yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                         Case IDODataType.Decimal
                             ' Decimals are sent with five places, for example 12.5 becomes
                             ' "12.50000".
@@ -157,7 +157,7 @@ setprop:
                                         ' This parses the same pattern that was sent. A value that
                                         ' does not parse is dropped by the empty Catch, and the
                                         ' cell keeps its old value.
-                                        Dim newdate As Date = Date.ParseExact(pv.ToString, "yyyyMMdd HH:mm:ss.fff", CultureInfo.CurrentCulture)
+                                        Dim newdate As Date = Date.ParseExact(pv.ToString, "yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                                         ' The column's .NET type name decides whether the value is
                                         ' stored typed or as text.
                                         If dc = "Date" Or dc = "DateTime" Then
@@ -399,7 +399,7 @@ setprop:
                                     Case IDODataType.Date
                                         'datetime fields - parse datetime assumes default locale -US
                                         Try
-                                            Dim newdate As Date = Date.ParseExact(pv.ToString, "yyyyMMdd HH:mm:ss.fff", CultureInfo.CurrentCulture)
+                                            Dim newdate As Date = Date.ParseExact(pv.ToString, "yyyyMMdd HH:mm:ss.fff", CultureInfo.InvariantCulture)
                                             If dc = "Date" Or dc = "DateTime" Then
                                                 ido.Rows(i).Item(pi) = newdate
                                             Else
