@@ -91,7 +91,7 @@ Partial Public Class DecisionRibbon
         aboutBox.ShowDialog()
     End Sub
 
-    Private Sub ScheduleDmaButton_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ScheduleExceleratorButton.Click
+    Private Sub ScheduleExceleratorButton_Click(sender As Object, e As Microsoft.Office.Tools.Ribbon.RibbonControlEventArgs) Handles ScheduleExceleratorButton.Click
         ' Excel's object model rejects calls while a cell is being edited, so each handler checks
         ' edit mode before touching the workbook.
         If Common.IsEditMode() Then

@@ -126,7 +126,7 @@ Public Class ViewCsiFormsAndFields
         End Try
     End Sub
 
-    Private Sub SelectFormDialog_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
+    Private Sub ViewCsiFormsAndFields_Shown(sender As System.Object, e As System.EventArgs) Handles Me.Shown
 
         'jump to the currently selected index
         If FormsDGV.SelectedRows.Count > 0 Then
@@ -151,7 +151,7 @@ Public Class ViewCsiFormsAndFields
         DecisionRibbon.CSIForms = Nothing
     End Sub
 
-    Private Sub FilterTextBox_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles FilterFormsTextBox.KeyDown
+    Private Sub FilterFormsTextBox_KeyDown(sender As Object, e As System.Windows.Forms.KeyEventArgs) Handles FilterFormsTextBox.KeyDown
         'if the user hits enter in the filter textbox, "click" the filter button for them
         If e.KeyCode = Keys.Enter Then
             ' Enter runs the same click handler, so both paths share the same filter logic.

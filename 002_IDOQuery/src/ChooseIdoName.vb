@@ -41,7 +41,7 @@ Public Class ChooseIdoName
     ''' <summary>
     ''' The form sets no AcceptButton or CancelButton, so Enter and Escape are mapped here by hand.
     ''' </summary>
-    Private Sub FindCollectionTexBox_KeyUp(sender As Object, e As KeyEventArgs) Handles FindCollectionTextBox.KeyUp
+    Private Sub FindCollectionTextBox_KeyUp(sender As Object, e As KeyEventArgs) Handles FindCollectionTextBox.KeyUp
         If e.KeyCode = Keys.Enter Then
             FindCollectionButton.PerformClick()
         End If
