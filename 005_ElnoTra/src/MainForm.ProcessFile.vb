@@ -1516,8 +1516,8 @@ Partial Public Class MainForm
                                         ' and types.
                                         tmpDs = _webService.LoadDataSet(SessionToken, IDO, ColList, "", "", "", 1)
                                         tmpDs.Tables(0).Clear()
-                                        Dim prevJob As String = ""
-                                        Dim prevItem As String = ""
+                                        Dim lastLookupItem As String = ""
+                                        Dim lastLookupJob As String = ""
                                         Dim iCount As Integer = 1
                                         For sheetRow As Integer = StartRow To EndRow
                                             Dim idoDR As DataRow = tmpDs.Tables(0).NewRow
@@ -1531,10 +1531,8 @@ Partial Public Class MainForm
                                                     Try
                                                         Dim tmpStr As String = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                         ' A Job cell containing NULL means the job is looked
-                                                        ' up rather than supplied. prevJob holds the item
-                                                        ' value of the last lookup and prevItem the job
-                                                        ' found for it. Consecutive rows for the same item
-                                                        ' reuse that result without another call.
+                                                        ' up rather than supplied. Consecutive rows for the same
+                                                        ' item reuse the job of the last lookup without another call.
                                                         If propName.Trim.ToUpper = "JOB" And tmpStr.ToUpper.Contains("NULL") Then
                                                             Select Case IDO.ToUpper.Trim
                                                                 Case "SLJOBROUTES"
@@ -1544,8 +1542,8 @@ Partial Public Class MainForm
                                                                     ' The found job is written into the Job cell, so the
                                                                     ' sheet keeps it for later rows and for the final
                                                                     ' save.
-                                                                    If prevJob <> ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
-                                                                        prevJob = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString
+                                                                    If lastLookupItem <> ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
+                                                                        lastLookupItem = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString
                                                                         Dim service As String = "PreSaveCurrOperSp"
                                                                         Dim idoName As String = "SLJobRoutes"
                                                                         Dim Item_Upd As String = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString
@@ -1579,7 +1577,7 @@ Partial Public Class MainForm
                                                                             tmpStr = Split(param, "</Parameter>")(3).ToString.Replace("<Parameter ByRef=""Y"" />", "")
 
                                                                             If tmpStr = "" Then tmpStr = "NOTFOUND"
-                                                                            prevItem = tmpStr
+                                                                            lastLookupJob = tmpStr
                                                                             ws.Cells.Item(sheetRow, jobCol).Value = tmpStr
                                                                         Catch ex1 As Exception
                                                                             Dim mssg As String
@@ -1591,12 +1589,12 @@ Partial Public Class MainForm
                                                                             End If
                                                                             DisplayOrLogErrorMessage(False, FileName, SLConfig, IDO, (sheetRow + 1).ToString & vbTab & mssg & vbTab & errs & vbTab & "IDO Returned error message:" & ex1.Message & vbTab & Date.UtcNow.ToString)
                                                                         End Try
-                                                                    ElseIf prevJob = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
-                                                                        tmpStr = prevItem
+                                                                    ElseIf lastLookupItem = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
+                                                                        tmpStr = lastLookupJob
                                                                         ws.Cells.Item(sheetRow, jobCol).Value = tmpStr
                                                                     End If
                                                                 Case "SLJOBMATLS"
-                                                                    If prevJob <> ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
+                                                                    If lastLookupItem <> ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
                                                                         Dim item_upd As String = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString
                                                                         item_upd = item_upd.Replace("'", "''")
                                                                         item_upd = item_upd.Replace("<~>", "''")
@@ -1610,7 +1608,7 @@ Partial Public Class MainForm
                                                                         ' the item has none.
                                                                         Dim jobValue As String = ws.Cells.Item(sheetRow, jobCol).Value.ToString.Trim.ToUpper
                                                                         If jobValue <> "NULL" Then
-                                                                            prevItem = jobValue
+                                                                            lastLookupJob = jobValue
                                                                             tmpStr = jobValue
                                                                         Else 'Not preloaded so look up the item's job
                                                                             Try
@@ -1619,11 +1617,11 @@ Partial Public Class MainForm
                                                                                 itmDs = _webService.LoadDataSet(SessionToken, "SLItems", "Job", "Item = '" & item_upd & "'", "", "", 1)
                                                                                 If itmDs.Tables(0).Rows.Count > 0 AndAlso itmDs.Tables(0).Rows(0).Item("Job").ToString.Trim <> "" Then
                                                                                     tmpStr = itmDs.Tables(0).Rows(0).Item("Job").ToString
-                                                                                    prevItem = tmpStr
-                                                                                    prevJob = item_upd
+                                                                                    lastLookupJob = tmpStr
+                                                                                    lastLookupItem = item_upd
                                                                                 Else
                                                                                     tmpStr = "NOTFOUND"
-                                                                                    prevItem = tmpStr
+                                                                                    lastLookupJob = tmpStr
                                                                                 End If
 
                                                                                 ws.Cells.Item(sheetRow, jobCol).Value = tmpStr
@@ -1631,8 +1629,8 @@ Partial Public Class MainForm
                                                                                 DisplayOrLogErrorMessage(False, FileName, SLConfig, IDO, (sheetRow + 1).ToString & vbTab & "Finding SLItemsIDO Returned error message:" & ex1.Message & vbTab & Date.UtcNow.ToString)
                                                                             End Try
                                                                         End If
-                                                                    ElseIf prevJob = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
-                                                                        tmpStr = prevItem
+                                                                    ElseIf lastLookupItem = ws.Cells.Item(sheetRow, itmitemCol).Value.ToString Then
+                                                                        tmpStr = lastLookupJob
                                                                         ws.Cells.Item(sheetRow, jobCol).Value = tmpStr
                                                                     End If
                                                             End Select
