@@ -124,7 +124,7 @@ Partial Public Class IDOClient
                 End Using
             End Using
 
-            'Parsing Web Exception for Invalid Url Request - AL-818
+            'Parsing Web Exception for Invalid Url Request
             outstring = System.Text.RegularExpressions.Regex.Replace(outstring, "&#[Xx][0-9A-Za-z]*;|&#[0-9A-Za-z]*;", "")
 
             Dim res As XDocument = XDocument.Parse(outstring)
@@ -184,7 +184,7 @@ Partial Public Class IDOClient
                 End Using
             End Using
 
-            'Parsing Web Exception for Invalid Url Request - AL-818
+            'Parsing Web Exception for Invalid Url Request
             outstring = System.Text.RegularExpressions.Regex.Replace(outstring, "&#[Xx][0-9A-Za-z]*;|&#[0-9A-Za-z]*;", "")
 
             Dim res As XDocument = XDocument.Parse(outstring)
@@ -235,7 +235,7 @@ Partial Public Class IDOClient
                 Using responseStream As Stream = webResponse.GetResponseStream()
                     Using sr As New StreamReader(responseStream)
                         outstring = sr.ReadToEnd()
-                        'Parsing Web Exception for Invalid Url Request - AL-818
+                        'Parsing Web Exception for Invalid Url Request
                         outstring = System.Text.RegularExpressions.Regex.Replace(outstring, "&#[Xx][0-9A-Za-z]*;|&#[0-9A-Za-z]*;", "")
                     End Using
                 End Using

@@ -283,7 +283,6 @@ Partial Public Class MainForm
                         End If
                     End If
 
-                    ' 09/20/2018 - Begin code change 225
                     If IsActive And ActionDropdown = "FILTERSELECT" And lastRow > 1 And ArchiveExchangeFolderColumn > -1 And ArchiveExchangeUsernameColumn > -1 And ArchiveExchangeOAuthClientIdColumn > -1 And ArchiveExchangeOAuthTenantIdColumn > -1 And ArchiveExchangeOAuthSecretColumn > -1 Then
                         ' add exchange folder to list of folders output this file to.
                         Dim ArchiveExchangeObject As ArchiveDefinition = New ArchiveDefinition
@@ -299,7 +298,6 @@ Partial Public Class MainForm
                             archiveExchange.Add(ArchiveExchangeObject)
                         End If
                     End If
-                    ' 09/20/2018 - End code change 225
 
                 End If
             End If
@@ -412,7 +410,6 @@ Partial Public Class MainForm
             Next
         End If
 
-        ' 09/20/2018 - Begin code change 225
         ' output to exchange
         If archiveExchange.Count > 0 Then
             For Each archive As ArchiveDefinition In archiveExchange
@@ -494,7 +491,6 @@ Partial Public Class MainForm
                 End Try
             Next
         End If
-        ' 09/20/2018 - End code change 225
 
 
 ProcessErrorMessage:
