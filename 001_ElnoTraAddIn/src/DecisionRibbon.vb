@@ -856,7 +856,7 @@ Partial Public Class DecisionRibbon
                 dataColumnHeader.Value2 = outputData.Columns(j).Caption
                 dataColumnHeader.Font.Bold = True
 
-                Dim column As DataColumn = CType(outputData.Columns(j), DataColumn)
+                Dim column As DataColumn = outputData.Columns(j)
                 Dim dataType As String = column.DataType.Name
 
                 Select Case dataType

@@ -96,9 +96,9 @@ Partial Public Class IDOClient
         Dim req As HttpWebRequest = Nothing
         Dim response As GetConfigurationsResponse = Nothing
         Try
-            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Tls Or
+            ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or
                                                               SecurityProtocolType.Tls11 Or
-                                                              SecurityProtocolType.Tls12), SecurityProtocolType)
+                                                              SecurityProtocolType.Tls12
             ServicePointManager.ServerCertificateValidationCallback = Function(se, cert, chain, sslerror) sslerror = SslPolicyErrors.None
 
             xml = New XDocument()
@@ -111,7 +111,7 @@ Partial Public Class IDOClient
             req = WebRequest.Create(configurationUrl)
             req.ContentType = "text/xml"
             req.Method = "POST"
-            req.Timeout = CInt(TimeSpan.FromMinutes(30).TotalMilliseconds)
+            req.Timeout = CInt(TimeSpan.FromMinutes(IDO_REQUEST_TIMEOUT_MINUTES).TotalMilliseconds)
             Using requestStream As Stream = req.GetRequestStream()
                 requestStream.Write(requestBytes, 0, requestBytes.Length)
             End Using
@@ -156,9 +156,9 @@ Partial Public Class IDOClient
         Dim req As HttpWebRequest = Nothing
         Dim response As GetConfigurationsResponse = Nothing
         Try
-            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Tls Or
+            ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or
                                                           SecurityProtocolType.Tls11 Or
-                                                          SecurityProtocolType.Tls12), SecurityProtocolType)
+                                                          SecurityProtocolType.Tls12
             ServicePointManager.ServerCertificateValidationCallback = Function(se, cert, chain, sslerror) sslerror = SslPolicyErrors.None
 
             xml = New XDocument()
@@ -171,7 +171,7 @@ Partial Public Class IDOClient
             req = WebRequest.Create(configurationUrl)
             req.ContentType = "text/xml"
             req.Method = "POST"
-            req.Timeout = CInt(TimeSpan.FromMinutes(30).TotalMilliseconds)
+            req.Timeout = CInt(TimeSpan.FromMinutes(IDO_REQUEST_TIMEOUT_MINUTES).TotalMilliseconds)
             Using requestStream As Stream = req.GetRequestStream()
                 requestStream.Write(requestBytes, 0, requestBytes.Length)
             End Using
@@ -216,9 +216,9 @@ Partial Public Class IDOClient
         Dim req As HttpWebRequest = Nothing
         Dim outstring As String = ""
         Try
-            ServicePointManager.SecurityProtocol = CType((SecurityProtocolType.Tls Or
+            ServicePointManager.SecurityProtocol = SecurityProtocolType.Tls Or
                                                           SecurityProtocolType.Tls11 Or
-                                                          SecurityProtocolType.Tls12), SecurityProtocolType)
+                                                          SecurityProtocolType.Tls12
             ServicePointManager.ServerCertificateValidationCallback = Function(se, cert, chain, sslerror) sslerror = SslPolicyErrors.None
 
             requestBytes = Encoding.UTF8.GetBytes(requestPayload)
@@ -226,7 +226,7 @@ Partial Public Class IDOClient
             req.CookieContainer = _cookieContainer
             req.ContentType = "text/xml"
             req.Method = "POST"
-            req.Timeout = CInt(TimeSpan.FromMinutes(30).TotalMilliseconds)
+            req.Timeout = CInt(TimeSpan.FromMinutes(IDO_REQUEST_TIMEOUT_MINUTES).TotalMilliseconds)
             Using requestStream As Stream = req.GetRequestStream()
                 requestStream.Write(requestBytes, 0, requestBytes.Length)
             End Using

@@ -120,7 +120,7 @@ Public Class QuerySettings
                     intIdoRecordCap = CInt(.GetValue(RegKeyName, IdoRecordCapRegValue, "-1").ToString)
                 End With
             Catch ex As Exception
-                intIdoRecordCap = CInt("-1")
+                intIdoRecordCap = -1
             End Try
             Return intIdoRecordCap
         End Get
