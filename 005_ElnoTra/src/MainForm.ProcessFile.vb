@@ -33,7 +33,7 @@ Partial Public Class MainForm
             Dim packageVersion As String = FileVersionInfo.GetVersionInfo(System.Reflection.Assembly.GetExecutingAssembly().Location).ProductVersion
             Dim ws As ExcelWorksheet = Nothing
             Dim wsConfig As ExcelWorksheet = Nothing
-            Dim writeStatLog As Boolean = True
+            Dim useDataDictionary As Boolean = True
 
             Try
                 SetOpenFileButtonText("Opening: " & Path.GetFileName(FileName))
@@ -135,7 +135,7 @@ Partial Public Class MainForm
                 Dim ArchiveFile As Boolean = False
                 Dim NullStr As String = ""
                 Dim ExcludeStr As String = ""
-                Dim TrimStr As Boolean = False
+                Dim SelectAsString As Boolean = False
                 Dim StartRowColNum As Integer = -1
                 Dim EndRowColNum As Integer = -1
                 Dim RecordDateColNum As Integer = -1
@@ -205,7 +205,7 @@ Partial Public Class MainForm
                                         ArchiveFile = True
                                     Case CI_NULLPROPS : NullStr = wsConfig.Cells(iRow, i).Value.ToString.Trim
                                     Case CI_EXCLUDEPROPS : ExcludeStr = wsConfig.Cells(iRow, i).Value.ToString.Trim
-                                    Case CI_SELECTSTRING : If wsConfig.Cells(iRow, i).Value.ToString.Trim.ToLower = "x" Then TrimStr = True
+                                    Case CI_SELECTSTRING : If wsConfig.Cells(iRow, i).Value.ToString.Trim.ToLower = "x" Then SelectAsString = True
                                 End Select
                             End If
                         End If
@@ -338,11 +338,11 @@ Partial Public Class MainForm
                         ' point at its own server, config and user. A failed login ends only
                         ' this sheet; the next config row is still read.
                         SessionToken = _webService.CreateSessionToken(SLUserName, SLUserPW, SLConfig)
-                        ' A token containing "<Sess" sets writeStatLog to False. That turns
+                        ' A token containing "<Sess" sets useDataDictionary to False. That turns
                         ' off the IdoTables and IdoProperties lookups and the per-column type
                         ' and length checks below. Column selectability is still tested
                         ' whenever Validate is set.
-                        writeStatLog = Not SessionToken.Contains("<Sess")
+                        useDataDictionary = Not SessionToken.Contains("<Sess")
                     Catch ex As Exception
                         DisplayOrLogErrorMessage(Validate, _IsCmd, FileName, SLConfig, IDO, ex.Message & vbCrLf & vbCrLf & "WebService URL:" & IWSUrl)
                         GoTo EndOfProcessing
@@ -486,7 +486,7 @@ Partial Public Class MainForm
                                 UpdateIncrementalProgressBarToMaximum()
                             End If
                         Case "INSERT", "UPDATE", "SELECT", "FILTERSELECT", "INSERTUPDATE"
-                            Dim propertiesFromConfigTab As String = ", "
+                            Dim dictionaryPropertyNames As String = ", "
                             Dim lenStr As String = ", "
                             Dim typeStr As String = ", "
                             ' A blank A1 marks the sheet as new. When Validate is on, property
@@ -505,7 +505,7 @@ Partial Public Class MainForm
                                 GoTo EndOfProcessing
                             End If
 
-                            If writeStatLog And Validate Then
+                            If useDataDictionary And Validate Then
                                 ' Names are embedded in filter strings, so single quotes are
                                 ' doubled to keep them inside the literal. On IdoTables the
                                 ' collection name has the form "_<config>_<IDO>". The first
@@ -544,7 +544,7 @@ Partial Public Class MainForm
                                 For iP As Integer = 0 To propertiesFromDataDictionaryDs.Tables(0).Rows.Count - 1
                                     Dim propname As String = propertiesFromDataDictionaryDs.Tables(0).Rows(iP)("PropertyName").ToString
                                     Dim dtype As String = propertiesFromDataDictionaryDs.Tables(0).Rows(iP)("EffectiveDataType").ToString
-                                    propertiesFromConfigTab = propertiesFromConfigTab & propname & ","
+                                    dictionaryPropertyNames = dictionaryPropertyNames & propname & ","
                                     If addRowsOfFields And Validate Then
                                         Try
                                             SetOpenFileButtonText(SLConfig & " " & IDO & " " & ws.Name & " " & propname)
@@ -557,9 +557,9 @@ Partial Public Class MainForm
                                             ' property takes its column.
                                             ws.Cells.Item(1, emptyPropColNum).Value = dtype & "/" & propertiesFromDataDictionaryDs.Tables(0).Rows(iP)("ColumnTableAlias").ToString & "/" & propertiesFromDataDictionaryDs.Tables(0).Rows(iP)("EffectiveDataLength").ToString
                                             ' Number formats apply to the whole column. With
-                                            ' TrimStr set, no formats are applied, matching the
+                                            ' SelectAsString set, no formats are applied, matching the
                                             ' later writes that store every value as text.
-                                            If TrimStr = False Then
+                                            If SelectAsString = False Then
                                                 Select Case dtype
                                                     Case "Date"
                                                         ws.Cells.Item(0, emptyPropColNum).Column.Style.NumberFormat = "mm/dd/yyyy"
@@ -610,13 +610,13 @@ Partial Public Class MainForm
                                         For ip2 As Integer = 0 To PL.Tables(0).Rows.Count - 1
                                             Dim propname As String = PL.Tables(0).Rows(ip2)("PropertyName").ToString
                                             Dim dtype As String = PL.Tables(0).Rows(ip2)("EffectiveDataType").ToString
-                                            propertiesFromConfigTab = propertiesFromConfigTab & propname & ", "
+                                            dictionaryPropertyNames = dictionaryPropertyNames & propname & ", "
                                             If Validate Then
                                                 Try
                                                     SetOpenFileButtonText(SLConfig & " " & IDO & " " & ws.Name & " " & propname)
                                                     ws.Cells.Item(0, emptyPropColNum).Value = propname
                                                     ws.Cells.Item(1, emptyPropColNum).Value = dtype & "/" & PL.Tables(0).Rows(ip2)("ColumnTableAlias").ToString & "/" & PL.Tables(0).Rows(ip2)("EffectiveDataLength").ToString
-                                                    If TrimStr = False Then
+                                                    If SelectAsString = False Then
                                                         Select Case dtype
                                                             Case "Date"
                                                                 ws.Cells.Item(0, emptyPropColNum).Column.Style.NumberFormat = "mm/dd/yyyy"
@@ -702,13 +702,13 @@ Partial Public Class MainForm
                                     Try
                                         SetOpenFileButtonText(SLConfig & " " & IDO & " " & ws.Name & " Validating Col:" & (iCol + 1).ToString & " " & colName)
                                         _webService.LoadDataSet(SessionToken, IDO, colName, "", "", "", 1)
-                                        ' Both Validate and writeStatLog hold here, so the
+                                        ' Both Validate and useDataDictionary hold here, so the
                                         ' data-dictionary set loaded above exists. Names
                                         ' starting with "UDF" (any case) or containing "UF_"
                                         ' skip the dictionary and are treated as 100-character
                                         ' strings. A name the dictionary does not list is
                                         ' logged and also treated as a 100-character string.
-                                        If writeStatLog And Mid(colName, 1, 3).ToUpper <> "UDF" And Not colName.ToUpper.Contains("UF_") Then
+                                        If useDataDictionary And Mid(colName, 1, 3).ToUpper <> "UDF" And Not colName.ToUpper.Contains("UF_") Then
                                             Dim dtdr() As DataRow = propertiesFromDataDictionaryDs.Tables(0).Select("PropertyName = '" & colName & "'", "")
                                             If dtdr.Length > 0 Then
                                                 colDataType = dtdr(0)("EffectiveDataType").ToString
@@ -830,7 +830,7 @@ Partial Public Class MainForm
                                     ' reaches this point, in sheet order. A column the data
                                     ' dictionary does not list gets an empty entry, so later
                                     ' positions stay aligned with ColList.
-                                    If Not propertiesFromConfigTab.Contains("," & colName & ",") Then
+                                    If Not dictionaryPropertyNames.Contains("," & colName & ",") Then
                                         lenStr = lenStr & ","
                                         typeStr = typeStr & ","
                                     Else
@@ -985,7 +985,7 @@ Partial Public Class MainForm
                                                             ws.Cells.Item(idoRow, iCol).Value = "NULL"
                                                             row = row & ws.Cells.Item(idoRow, iCol).Value.ToString & vbTab
                                                         ElseIf Not IsDBNull(outputDs.Tables(0).Rows(0)(propName)) Then
-                                                            If TrimStr Then
+                                                            If SelectAsString Then
                                                                 ws.Cells.Item(idoRow, iCol).Value = outputDs.Tables(0).Rows(0)(propName).ToString
                                                             Else
                                                                 ws.Cells.Item(idoRow, iCol).Value = outputDs.Tables(0).Rows(0)(propName)
@@ -1060,14 +1060,14 @@ Partial Public Class MainForm
                                     ' sheet does not already have it and the data dictionary
                                     ' lists it.
                                     Dim inPropsContainsRecordDate As Boolean = False
-                                    Dim mrcd As Boolean = RecordDateColNum > -1
-                                    If mrcd Then
+                                    Dim hasLastModifiedTimeColumn As Boolean = RecordDateColNum > -1
+                                    If hasLastModifiedTimeColumn Then
                                         Dim inProps() As String = ColList.Split({","}, StringSplitOptions.RemoveEmptyEntries)
                                         inPropsContainsRecordDate = (From p In inProps
                                                                      Where p.Trim.ToLower = "recorddate"
                                                                      Select p).Count > 0
                                         If inPropsContainsRecordDate = False Then
-                                            Dim outProps() As String = propertiesFromConfigTab.Split({","}, StringSplitOptions.RemoveEmptyEntries)
+                                            Dim outProps() As String = dictionaryPropertyNames.Split({","}, StringSplitOptions.RemoveEmptyEntries)
                                             inPropsContainsRecordDate = (From p In outProps
                                                                          Where p.Trim.ToLower = "recorddate"
                                                                          Select p).Count > 0
@@ -1082,7 +1082,7 @@ Partial Public Class MainForm
                                         GoTo EndOfProcessing
                                     End Try
 
-                                    If mrcd Then
+                                    If hasLastModifiedTimeColumn Then
                                         'Write the latest RecordDate back to the config sheet
                                         If inPropsContainsRecordDate AndAlso Not inputDs Is Nothing AndAlso inputDs.Tables(0).Rows.Count > 0 Then
                                             ' The newest RecordDate is written into the config
@@ -1137,7 +1137,7 @@ Partial Public Class MainForm
                                                 ws.Cells.Item(excelRow, iCol).Value = "NULL"
                                                 row = row & ws.Cells.Item(excelRow, iCol).Value.ToString & vbTab
                                             ElseIf inputDs.Tables(0).Columns.Contains(colName) AndAlso Not IsDBNull(iDOResult(colName)) Then
-                                                If TrimStr Then
+                                                If SelectAsString Then
                                                     ws.Cells.Item(excelRow, iCol).Value = iDOResult(colName).ToString
                                                 Else
                                                     ws.Cells.Item(excelRow, iCol).Value = iDOResult(colName)
