@@ -1228,22 +1228,22 @@ Partial Public Class MainForm
                                                         ' exclude settings.
                                                         Dim lenIdx As Integer = -1
                                                         For iCol = 0 To propsEndCol
-                                                            Dim equivDataType As String
+                                                            Dim cellText As String
                                                             Dim propName As String = ws.Cells.Item(0, iCol).Value.ToString
                                                             Dim dsCol As Integer = outputDs.Tables(0).Columns.IndexOf(propName)
                                                             If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False Then lenIdx += 1
                                                             If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False AndAlso dsCol > -1 Then
-                                                                equivDataType = ""
+                                                                cellText = ""
                                                                 If Not IsDBNull(ws.Cells.Item(sheetRow, iCol).Value) AndAlso Not (ws.Cells.Item(sheetRow, iCol).Value Is Nothing) Then
                                                                     If IsNumeric(ws.Cells.Item(sheetRow, iCol).Value) Then
-                                                                        equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                        cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                                     ElseIf IsDate(ws.Cells.Item(sheetRow, iCol).Value) Then
-                                                                        equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                        cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                                     ElseIf ws.Cells.Item(sheetRow, iCol).Value.ToString > "" Then
-                                                                        equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                        cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                                     End If
                                                                 Else
-                                                                    equivDataType = ""
+                                                                    cellText = ""
                                                                 End If
 
                                                                 If propName.ToLower.Contains("uf_") Then
@@ -1255,19 +1255,19 @@ Partial Public Class MainForm
                                                                 ' The text NULL clears string columns and leaves
                                                                 ' date columns untouched. Any other value is written
                                                                 ' only when its text differs from the loaded value.
-                                                                If equivDataType.Trim.ToUpper = "NULL" And orDR.Item(dsCol).GetType.ToString.Contains("String") Then
+                                                                If cellText.Trim.ToUpper = "NULL" And orDR.Item(dsCol).GetType.ToString.Contains("String") Then
                                                                     orDR.Item(dsCol) = DBNull.Value
-                                                                ElseIf equivDataType.Trim.ToUpper = "NULL" And orDR.Item(dsCol).GetType.ToString.Contains("Date") Then
+                                                                ElseIf cellText.Trim.ToUpper = "NULL" And orDR.Item(dsCol).GetType.ToString.Contains("Date") Then
                                                                     'Dates are left unchanged
-                                                                ElseIf equivDataType > "" And equivDataType <> orDR.Item(dsCol).ToString Then
+                                                                ElseIf cellText > "" And cellText <> orDR.Item(dsCol).ToString Then
                                                                     ' When a numeric length is known, the text is cut to
                                                                     ' that length and stored as typed; with length 7,
                                                                     ' "ABCDEFGHIJ" becomes "ABCDEFG". Without a length,
                                                                     ' or for Guid columns, the text is stored as typed.
                                                                     If LengthArr.Length > lenIdx AndAlso LengthArr(lenIdx) IsNot Nothing AndAlso Not orDR.Item(dsCol).GetType.ToString.Contains("Guid") AndAlso IsNumeric(LengthArr(lenIdx).ToString) Then
-                                                                        orDR.Item(dsCol) = Mid(equivDataType, 1, CInt(LengthArr(lenIdx)))
+                                                                        orDR.Item(dsCol) = Mid(cellText, 1, CInt(LengthArr(lenIdx)))
                                                                     Else
-                                                                        orDR.Item(dsCol) = equivDataType
+                                                                        orDR.Item(dsCol) = cellText
                                                                     End If
                                                                 End If
                                                             End If
@@ -1370,17 +1370,17 @@ Partial Public Class MainForm
                                                     For iCol = 0 To propsEndCol
                                                         Dim propName As String = ws.Cells.Item(0, iCol).Value.ToString
                                                         If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False Then
-                                                            Dim equivDataType As String = ""
+                                                            Dim cellText As String = ""
                                                             If Not IsDBNull(ws.Cells.Item(sheetRow, iCol).Value) AndAlso Not (ws.Cells.Item(sheetRow, iCol).Value Is Nothing) Then
                                                                 If IsNumeric(ws.Cells.Item(sheetRow, iCol).Value) Then
-                                                                    equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                    cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                                 ElseIf IsDate(ws.Cells.Item(sheetRow, iCol).Value) Then
-                                                                    equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                    cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                                 ElseIf ws.Cells.Item(sheetRow, iCol).Value.ToString > "" Then
-                                                                    equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                    cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                                 End If
                                                             Else
-                                                                equivDataType = ""
+                                                                cellText = ""
                                                             End If
 
                                                             If propName.ToLower.Contains("uf_") Then
@@ -1389,18 +1389,18 @@ Partial Public Class MainForm
                                                                 sde = sde & propName & ":" & outputDs.Tables(0).Columns.Item(iCol).GetType.ToString & ":" & idoDR.Item(iCol).GetType.ToString & vbCrLf
                                                             End If
 
-                                                            If equivDataType.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("String") Then
+                                                            If cellText.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("String") Then
                                                                 idoDR.Item(iCol) = DBNull.Value
-                                                            ElseIf equivDataType.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("Date") Then
+                                                            ElseIf cellText.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("Date") Then
                                                                 'Dates are left unchanged
-                                                            ElseIf equivDataType > "" And equivDataType <> idoDR.Item(iCol).ToString Then
+                                                            ElseIf cellText > "" And cellText <> idoDR.Item(iCol).ToString Then
                                                                 If LengthArr.Length > iCol AndAlso LengthArr(iCol) IsNot Nothing AndAlso Not idoDR.Item(iCol).GetType.ToString.Contains("Guid") AndAlso IsNumeric(LengthArr(iCol).ToString) Then
-                                                                    idoDR.Item(iCol) = Mid(equivDataType, 1, CInt(LengthArr(iCol)))
+                                                                    idoDR.Item(iCol) = Mid(cellText, 1, CInt(LengthArr(iCol)))
                                                                 Else
-                                                                    equivDataType = equivDataType.Replace("'", "''")
-                                                                    equivDataType = equivDataType.Replace("<~>", "''")
-                                                                    equivDataType = equivDataType.Replace("&", "&amp;").Replace(">", "&gt;").Replace("<", "&lt;")
-                                                                    idoDR.Item(iCol) = equivDataType
+                                                                    cellText = cellText.Replace("'", "''")
+                                                                    cellText = cellText.Replace("<~>", "''")
+                                                                    cellText = cellText.Replace("&", "&amp;").Replace(">", "&gt;").Replace("<", "&lt;")
+                                                                    idoDR.Item(iCol) = cellText
                                                                 End If
                                                             End If
                                                         End If
@@ -1420,17 +1420,17 @@ Partial Public Class MainForm
                                                 For iCol = 0 To propsEndCol
                                                     Dim propName As String = ws.Cells.Item(0, iCol).Value.ToString
                                                     If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False Then
-                                                        Dim equivDataType As String = ""
+                                                        Dim cellText As String = ""
                                                         If Not IsDBNull(ws.Cells.Item(sheetRow, iCol).Value) AndAlso Not (ws.Cells.Item(sheetRow, iCol).Value Is Nothing) Then
                                                             If IsNumeric(ws.Cells.Item(sheetRow, iCol).Value) Then
-                                                                equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                             ElseIf IsDate(ws.Cells.Item(sheetRow, iCol).Value) Then
-                                                                equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                             ElseIf ws.Cells.Item(sheetRow, iCol).Value.ToString > "" Then
-                                                                equivDataType = ws.Cells.Item(sheetRow, iCol).Value.ToString
+                                                                cellText = ws.Cells.Item(sheetRow, iCol).Value.ToString
                                                             End If
                                                         Else
-                                                            equivDataType = ""
+                                                            cellText = ""
                                                         End If
 
                                                         If propName.ToLower.Contains("uf_") Then
@@ -1439,18 +1439,18 @@ Partial Public Class MainForm
                                                             row = row & propName & ":" & outputDs.Tables(0).Columns.Item(iCol).GetType.ToString & ":" & idoDR.Item(iCol).GetType.ToString & vbCrLf
                                                         End If
 
-                                                        If equivDataType.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("String") Then
+                                                        If cellText.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("String") Then
                                                             idoDR.Item(iCol) = DBNull.Value
-                                                        ElseIf equivDataType.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("Date") Then
+                                                        ElseIf cellText.Trim.ToUpper = "NULL" And idoDR.Item(iCol).GetType.ToString.Contains("Date") Then
                                                             'Dates are left unchanged
-                                                        ElseIf equivDataType > "" Then
+                                                        ElseIf cellText > "" Then
                                                             If LengthArr.Length > iCol AndAlso LengthArr(iCol) IsNot Nothing AndAlso Not idoDR.Item(iCol).GetType.ToString.Contains("Guid") AndAlso IsNumeric(LengthArr(iCol).ToString) Then
-                                                                idoDR.Item(iCol) = Mid(equivDataType, 1, CInt(LengthArr(iCol)))
+                                                                idoDR.Item(iCol) = Mid(cellText, 1, CInt(LengthArr(iCol)))
                                                             Else
-                                                                equivDataType = equivDataType.Replace("'", "''")
-                                                                equivDataType = equivDataType.Replace("<~>", "''")
-                                                                equivDataType = equivDataType.Replace("&", "&amp;").Replace(">", "&gt;").Replace("<", "&lt;")
-                                                                idoDR.Item(iCol) = equivDataType
+                                                                cellText = cellText.Replace("'", "''")
+                                                                cellText = cellText.Replace("<~>", "''")
+                                                                cellText = cellText.Replace("&", "&amp;").Replace(">", "&gt;").Replace("<", "&lt;")
+                                                                idoDR.Item(iCol) = cellText
                                                             End If
                                                         End If
                                                     End If
