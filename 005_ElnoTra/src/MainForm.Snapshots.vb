@@ -14,8 +14,8 @@ Partial Public Class MainForm
     ''' only load, ConfigInfo or header-row failures skip straight to the error display, and then
     ''' nothing is archived.
     ''' </summary>
-    Private Sub ProcessSnapshots(FileName As String, _IsCmd As Boolean)
-        Dim ErrorMessageSb As String = ""
+    Private Sub ProcessSnapshots(FileName As String, isCmd As Boolean)
+        Dim errorMessages As String = ""
 
         SetOpenFileButtonText("Processing Snapshots")
 
@@ -44,7 +44,7 @@ Partial Public Class MainForm
                 wb = GemBox.Spreadsheet.ExcelFile.Load(FileName, LoadOptions.XlsDefault)
             End If
         Catch ex As Exception
-            ErrorMessageSb += "Error loading Excel file " & FileName _
+            errorMessages += "Error loading Excel file " & FileName _
                 & ". Are there write permissions? " & ex.Message & vbCrLf
             GoTo ProcessErrorMessage
         End Try
@@ -53,7 +53,7 @@ Partial Public Class MainForm
         Try
             configWS = wb.Worksheets("ConfigInfo")
         Catch ex As Exception
-            ErrorMessageSb += "Error finding worksheet named 'ConfigInfo' " & ex.Message & vbCrLf
+            errorMessages += "Error finding worksheet named 'ConfigInfo' " & ex.Message & vbCrLf
             GoTo ProcessErrorMessage
         End Try
 
@@ -70,7 +70,7 @@ Partial Public Class MainForm
                 End If
             Next
         Catch ex As Exception
-            ErrorMessageSb += "Error finding Config table column label that starts with 'Sheet Name' " & ex.Message & vbCrLf
+            errorMessages += "Error finding Config table column label that starts with 'Sheet Name' " & ex.Message & vbCrLf
             GoTo ProcessErrorMessage
         End Try
 
@@ -136,7 +136,7 @@ Partial Public Class MainForm
                         End Select
                     End If
                 Catch ex As Exception
-                    ErrorMessageSb += "Error reading Col:" & col.ToString & " " & ex.Message & vbCrLf
+                    errorMessages += "Error reading Col:" & col.ToString & " " & ex.Message & vbCrLf
                 End Try
             Next col
             ' Rows whose Config value contains "DECISION" run only when licensed; all other rows
@@ -168,7 +168,7 @@ Partial Public Class MainForm
                                 Next
                             Next
                         Catch ex As Exception
-                            ErrorMessageSb += "Could not recalculate formulas on " & SheetName & ": " & ex.Message & vbCrLf
+                            errorMessages += "Could not recalculate formulas on " & SheetName & ": " & ex.Message & vbCrLf
                         End Try
 
                         ' ConfigInfo is recalculated too, so that directory and credential values
@@ -183,7 +183,7 @@ Partial Public Class MainForm
                                 Next
                             Next
                         Catch ex As Exception
-                            ErrorMessageSb += "Could not recalculate formulas on ConfigInfo: " & ex.Message & vbCrLf
+                            errorMessages += "Could not recalculate formulas on ConfigInfo: " & ex.Message & vbCrLf
                         End Try
                     End If
 
@@ -213,7 +213,7 @@ Partial Public Class MainForm
 
 
                         Catch ex As Exception
-                            ErrorMessageSb += "Could not replace formulas: " & ex.Message & vbCrLf
+                            errorMessages += "Could not replace formulas: " & ex.Message & vbCrLf
                         End Try
                     End If
 
@@ -226,7 +226,7 @@ Partial Public Class MainForm
                             End If
 
                         Catch ex As Exception
-                            ErrorMessageSb += "Could not hide sheet (" & SheetName & "): " & ex.Message & vbCrLf
+                            errorMessages += "Could not hide sheet (" & SheetName & "): " & ex.Message & vbCrLf
                         End Try
                     End If
 
@@ -249,7 +249,7 @@ Partial Public Class MainForm
                             wb.Worksheets.AddCopy(sheetNameArchive, ws)
                             wb.Worksheets(sheetNameArchive).Visibility = SheetVisibility.Visible
                         Catch ex As Exception
-                            ErrorMessageSb += "Could not archive " & SheetName & " to " & sheetNameArchive & ": " & ex.Message & vbCrLf
+                            errorMessages += "Could not archive " & SheetName & " to " & sheetNameArchive & ": " & ex.Message & vbCrLf
                         End Try
                     End If
 
@@ -346,7 +346,7 @@ Partial Public Class MainForm
                     End If
 
                 Catch ex As Exception
-                    ErrorMessageSb += "Could not archive file to local directory: " & ex.Message & vbCrLf
+                    errorMessages += "Could not archive file to local directory: " & ex.Message & vbCrLf
                 End Try
             Next
         End If
@@ -398,14 +398,14 @@ Partial Public Class MainForm
                         ' upload.
                         SharePointClient.UploadFile(spFileName, archive.Username, archive.Password, OutputFileName)
                     Catch ex As Exception
-                        ErrorMessageSb += "Could not archive file to SharePoint: " & ex.Message & vbCrLf
+                        errorMessages += "Could not archive file to SharePoint: " & ex.Message & vbCrLf
                     End Try
 
                     ' Runs even when the upload failed, because the inner Try catches that
                     ' failure.
                     If File.Exists(OutputFileName) Then File.Delete(OutputFileName)
                 Catch ex As Exception
-                    ErrorMessageSb += "Could not archive file to SharePoint: " & ex.Message & vbCrLf
+                    errorMessages += "Could not archive file to SharePoint: " & ex.Message & vbCrLf
                 End Try
             Next
         End If
@@ -482,21 +482,21 @@ Partial Public Class MainForm
                         ' Save the item to the folder
                         mailItem.Save(f)
                     Catch ex As Exception
-                        ErrorMessageSb += "Could not archive file to Exchange: " & ex.Message & vbCrLf
+                        errorMessages += "Could not archive file to Exchange: " & ex.Message & vbCrLf
                     End Try
 
                     If File.Exists(OutputFileName) Then File.Delete(OutputFileName)
                 Catch ex As Exception
-                    ErrorMessageSb += "Could not archive file to Exchange: " & ex.Message & vbCrLf
+                    errorMessages += "Could not archive file to Exchange: " & ex.Message & vbCrLf
                 End Try
             Next
         End If
 
 
 ProcessErrorMessage:
-        ' The parameter _IsCmd decides here, so command-line runs never show the message box.
-        If ErrorMessageSb.Trim <> "" AndAlso _IsCmd = False Then
-            ShowMsgBox(ErrorMessageSb)
+        ' The parameter isCmd decides here, so command-line runs never show the message box.
+        If errorMessages.Trim <> "" AndAlso isCmd = False Then
+            ShowMsgBox(errorMessages)
         End If
     End Sub
 
