@@ -353,11 +353,11 @@ Public Class ADUCalculator
                 For Each dr In rowsDated
                     ' Rows without a usable date are skipped.
                     If IsDate(dr("TransDate")) AndAlso CDate(dr("TransDate")) > Date.MinValue Then
-                        Dim importYear1 As New ItemTransaction() With {
+                        Dim historyTransaction As New ItemTransaction() With {
                             .TransDate = GetNextMcalDate(CDate(dr("TransDate"))),
                             .Qty = Math.Abs(If(IsNumeric(dr("Qty")), CDec(dr("Qty")), 0))
                         }
-                        consoListADO.Add(importYear1)
+                        consoListADO.Add(historyTransaction)
                         cnt += 1
                     End If
                 Next
@@ -388,19 +388,19 @@ Public Class ADUCalculator
                 ' Loop and store data points
                 For Each dr In rowsDemand
                     If IsDate(dr("DueDate")) AndAlso CDate(dr("DueDate")) > Date.MinValue Then
-                        Dim importYear3 As New ItemTransaction
+                        Dim demandTransaction As New ItemTransaction
 
                         ' Past due demand is moved to the next business day from today
                         If CDate(dr("DueDate")).Date < DateTime.Now.Date Then
                             ' A past-due date goes to today when today is a business day,
                             ' otherwise to the next one.
-                            importYear3.TransDate = GetNextMcalDate(DateTime.Now)
+                            demandTransaction.TransDate = GetNextMcalDate(DateTime.Now)
                         Else
-                            importYear3.TransDate = GetNextMcalDate(CDate(dr("DueDate")))
+                            demandTransaction.TransDate = GetNextMcalDate(CDate(dr("DueDate")))
                         End If
 
-                        importYear3.Qty = If(IsNumeric(dr("QtyReq")), CDec(dr("QtyReq")), 0)
-                        mpsTransOfThisItem.Add(importYear3)
+                        demandTransaction.Qty = If(IsNumeric(dr("QtyReq")), CDec(dr("QtyReq")), 0)
+                        mpsTransOfThisItem.Add(demandTransaction)
                         cnt += 1
                     End If
                 Next

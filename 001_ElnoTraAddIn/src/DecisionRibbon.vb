@@ -118,17 +118,17 @@ Partial Public Class DecisionRibbon
                     Where t.Path.Contains("Excelerator Daily Process")
                     Select t
 
-                Dim countt As Integer = founds.Count
+                Dim taskCount As Integer = founds.Count
                 ' Numbering skips 1. With no matching task the name stays "Excelerator Daily
-                ' Process". With one match countt becomes 2, giving "Excelerator Daily Process 2".
+                ' Process". With one match taskCount becomes 2, giving "Excelerator Daily Process 2".
                 ' With two matches it becomes "Excelerator Daily Process 3". The match is a
                 ' substring test on the task path, so any task whose path contains the base name
                 ' is counted.
-                If countt > 0 Then countt += 1
+                If taskCount > 0 Then taskCount += 1
 
-                Dim newt As String = "Excelerator Daily Process"
+                Dim taskName As String = "Excelerator Daily Process"
 
-                If countt > 0 Then newt += " " & countt.ToString
+                If taskCount > 0 Then taskName += " " & taskCount.ToString
 
                 Dim myId As String = System.Environment.UserDomainName & "\" & System.Environment.UserName
 
@@ -172,10 +172,10 @@ Partial Public Class DecisionRibbon
                             td.Triggers.Add(trigger)
 
                             ' The prefilled definition is shown in the editor so the user can
-                            ' adjust it before it is saved. newt and the root folder path are
+                            ' adjust it before it is saved. taskName and the root folder path are
                             ' passed for the task's name and folder. Only an OK result shows the
                             ' confirmation.
-                            Using tm As New TaskEditDialog(ts, td, True, True, newt, ts.RootFolder.Path)
+                            Using tm As New TaskEditDialog(ts, td, True, True, taskName, ts.RootFolder.Path)
                                 Dim result = tm.ShowDialog()
                                 If result = System.Windows.Forms.DialogResult.OK Then
                                     MessageBox.Show("Task Scheduled!" + ControlChars.CrLf + ControlChars.CrLf + "NOTE: Excelerator cannot run when this workbook is open!", "Success", MessageBoxButtons.OK, MessageBoxIcon.Information)

@@ -577,7 +577,7 @@ Partial Public Class IDOClient
     Public Function Load(idoName As String, propertyList As String, filter As String, sort As String, _
                          clmMethodName As String, clmMethodArguments As List(Of String), recordCap As Integer) As DataTable
 
-        Dim properties As List(Of String) = Nothing, cleanedPropertyList As String = ""
+        Dim properties As List(Of String) = Nothing, invalidCharPattern As String = ""
         Dim invalidProperties As List(Of String) = Nothing, orderByKey As Integer = 0
         Dim returnedTable As DataTable = Nothing, nextCollectionId As String = ""
         Dim fillAgain As Boolean = False
@@ -608,15 +608,15 @@ Partial Public Class IDOClient
             If recordCap < 0 Then recordCap = 200
 
             properties = propertyList.Split({","c}, StringSplitOptions.RemoveEmptyEntries).Distinct.ToList
-            ' This is a pattern for any character outside letters, digits and underscore, not a
-            ' property list; a name such as "A.B" or "A B" matches it and is rejected.
-            cleanedPropertyList = "[^_0-9A-Za-z]"
+            ' Any character outside letters, digits and underscore; a name such as "A.B" or "A B"
+            ' matches it and is rejected.
+            invalidCharPattern = "[^_0-9A-Za-z]"
 
             invalidProperties = New List(Of String)
 
             For i As Integer = 0 To properties.Count - 1
                 properties(i) = properties(i).Trim
-                If Regex.IsMatch(properties(i), cleanedPropertyList) Then
+                If Regex.IsMatch(properties(i), invalidCharPattern) Then
                     invalidProperties.Add(properties(i))
                 End If
             Next
@@ -670,7 +670,7 @@ Partial Public Class IDOClient
             Throw ex
         Finally
             properties = Nothing
-            cleanedPropertyList = Nothing
+            invalidCharPattern = Nothing
             invalidProperties = Nothing
             orderByKey = 0
             returnedTable = Nothing
