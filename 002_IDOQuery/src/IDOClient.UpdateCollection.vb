@@ -122,7 +122,7 @@ Partial Public Class IDOClient
     Private _cookies As CookieContainer
 
     ' maximum available timeout before an exception is triggered on the server
-    Private _maxTimeoutTicks As TimeSpan
+    Private _maxTimeout As TimeSpan
 
     Private _logActivity As Boolean
 
@@ -217,11 +217,11 @@ Partial Public Class IDOClient
             Dim parentDataTable As DataTable = updateDataSet.Tables(updateDataSet.DataSetName)
             ' All rows of the primary table are sent, unchanged ones with Action "None". The
             ' GetChanges copy only decides whether anything is sent at all.
-            For Each changedRow As DataRow In parentDataTable.Rows
-                Dim requestItem As Models.UpdateCollectionRequestDataItem = Me.CreateUpdateRequestItem(changedRow)
+            For Each parentRow As DataRow In parentDataTable.Rows
+                Dim requestItem As Models.UpdateCollectionRequestDataItem = Me.CreateUpdateRequestItem(parentRow)
 
-                For Each dr As DataRelation In parentDataTable.ChildRelations
-                    Dim drChildRows As DataRow() = changedRow.GetChildRows(dr)
+                For Each relation As DataRelation In parentDataTable.ChildRelations
+                    Dim drChildRows As DataRow() = parentRow.GetChildRows(relation)
                     If drChildRows Is Nothing OrElse drChildRows.Length = 0 Then
                         Continue For
                     End If
@@ -234,8 +234,8 @@ Partial Public Class IDOClient
                     nestedUpdateCollection.LinkBy = New Models.UpdateCollectionRequestDataLinkBy()
                     nestedUpdateCollection.LinkBy.PropertyPair = New Models.UpdateCollectionRequestDataPropertyPair()
                     ' Only the first column pair of the relation is sent as the link.
-                    nestedUpdateCollection.LinkBy.PropertyPair.Parent = dr.ParentColumns(0).ColumnName
-                    nestedUpdateCollection.LinkBy.PropertyPair.Child = dr.ChildColumns(0).ColumnName
+                    nestedUpdateCollection.LinkBy.PropertyPair.Parent = relation.ParentColumns(0).ColumnName
+                    nestedUpdateCollection.LinkBy.PropertyPair.Child = relation.ChildColumns(0).ColumnName
                     nestedUpdateCollection.Name = drChildRows(0).Table.TableName
                     nestedUpdateCollection.RefreshAfterUpdate = "Y"
                     nestedUpdateCollection.ItemList = New Models.UpdateCollectionRequestDataItems()
@@ -675,12 +675,12 @@ Partial Public Class IDOClient
             request.Method = "POST"
 
             ' convert from TimeSpan to Milliseconds of type Integer and let implicit method set the value to the ReadWriteTimeout
-            request.Timeout = CInt(Me._maxTimeoutTicks.TotalMilliseconds)
+            request.Timeout = CInt(Me._maxTimeout.TotalMilliseconds)
             ' The TimeSpan is cut to whole milliseconds and used for the overall request, each
             ' stream read or write, and the 100-continue wait. CInt overflows past
             ' Integer.MaxValue milliseconds, about 24.8 days.
-            request.ReadWriteTimeout = CInt(Me._maxTimeoutTicks.TotalMilliseconds)
-            request.ContinueTimeout = CInt(Me._maxTimeoutTicks.TotalMilliseconds)
+            request.ReadWriteTimeout = CInt(Me._maxTimeout.TotalMilliseconds)
+            request.ContinueTimeout = CInt(Me._maxTimeout.TotalMilliseconds)
 
             If Me._logActivity Then
                 For Each strHeader As String In request.Headers.Keys

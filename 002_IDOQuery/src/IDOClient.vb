@@ -29,13 +29,13 @@ Partial Public Class IDOClient
             '' ====================================================
             ' monkey with timeout tick
             ' ====================================================
-            _maxTimeoutTicks = TimeSpan.FromSeconds(120)
+            _maxTimeout = TimeSpan.FromSeconds(120)
 
             ' The result is the largest of 120 seconds and the binding's send, open and receive
             ' timeouts. A 10-minute receive timeout gives 10 minutes.
-            If binding.SendTimeout > _maxTimeoutTicks Then _maxTimeoutTicks = binding.SendTimeout
-            If binding.OpenTimeout > _maxTimeoutTicks Then _maxTimeoutTicks = binding.OpenTimeout
-            If binding.ReceiveTimeout > _maxTimeoutTicks Then _maxTimeoutTicks = binding.ReceiveTimeout
+            If binding.SendTimeout > _maxTimeout Then _maxTimeout = binding.SendTimeout
+            If binding.OpenTimeout > _maxTimeout Then _maxTimeout = binding.OpenTimeout
+            If binding.ReceiveTimeout > _maxTimeout Then _maxTimeout = binding.ReceiveTimeout
 
             '' ====================================================
             ' fetch the url of the runtime
