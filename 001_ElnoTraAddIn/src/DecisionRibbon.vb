@@ -766,10 +766,10 @@ Partial Public Class DecisionRibbon
                     ' Add data rows to worksheet
                     For i As Integer = 0 To dataTable.Rows.Count - 1 Step 1
                         For j As Integer = 0 To dataTable.Columns.Count - 1 Step 1
-                            Dim dataColumnHeader As Excel.Range = CType(worksheet.Cells(i + 2, j + 1), Excel.Range)
+                            Dim dataCell As Excel.Range = CType(worksheet.Cells(i + 2, j + 1), Excel.Range)
                             ' Data starts at row 2, under the header row. Excel rows and columns
                             ' are 1-based, hence the +2 and +1.
-                            dataColumnHeader.Value2 = dataTable.Rows(i)(j)
+                            dataCell.Value2 = dataTable.Rows(i)(j)
                         Next
                     Next
                 End If
@@ -873,8 +873,8 @@ Partial Public Class DecisionRibbon
                 ' Add data rows to worksheet
                 For i As Integer = 0 To outputData.Rows.Count - 1 Step 1
                     For j As Integer = 0 To outputData.Columns.Count - 1 Step 1
-                        Dim dataColumnHeader As Excel.Range = CType(worksheet.Cells(i + 2, j + 1), Excel.Range)
-                        dataColumnHeader.Value2 = outputData.Rows(i)(j)
+                        Dim dataCell As Excel.Range = CType(worksheet.Cells(i + 2, j + 1), Excel.Range)
+                        dataCell.Value2 = outputData.Rows(i)(j)
                     Next
                 Next
             End If

@@ -69,10 +69,10 @@ Public Class ViewCsiFormsAndFields
             FormsDGV.DataSource = Nothing
 
             'load the entire list
-            Dim result1 As List(Of FormDef) = Nothing
+            Dim forms As List(Of FormDef) = Nothing
             ' The full list, sorted by caption, is always built first. It stands whenever the
             ' filter text is empty, and filterBy is then ignored.
-            result1 = (From f In StringsDB.Forms
+            forms = (From f In StringsDB.Forms
                                Order By f.Caption
                                Select f).ToList()
 
@@ -83,19 +83,19 @@ Public Class ViewCsiFormsAndFields
                 Select Case filterBy
 
                     Case FilterByEnum.Caption
-                        result1 = (From f In StringsDB.Forms
+                        forms = (From f In StringsDB.Forms
                                     Where f.Caption.ToLower().Contains(filter.ToLower())
                                     Order By f.Caption
                                     Select f).ToList()
 
                     Case FilterByEnum.Name
-                        result1 = (From f In StringsDB.Forms
+                        forms = (From f In StringsDB.Forms
                                      Where f.Name.ToLower().Contains(filter.ToLower())
                                      Order By f.Name
                                      Select f).ToList()
 
                     Case FilterByEnum.Collection
-                        result1 = (From f In StringsDB.Forms
+                        forms = (From f In StringsDB.Forms
                                  Where f.Collection.ToLower().Contains(filter.ToLower())
                                  Order By f.Collection
                                  Select f).ToList()
@@ -104,9 +104,9 @@ Public Class ViewCsiFormsAndFields
 
             'load the DGV with the filtered list
             Dim listBindingSource As BindingList(Of FormDef) = New BindingList(Of FormDef)
-            If Not result1 Is Nothing Then
-                If result1.Count > 0 Then
-                    For Each frm As FormDef In result1
+            If Not forms Is Nothing Then
+                If forms.Count > 0 Then
+                    For Each frm As FormDef In forms
                         listBindingSource.Add(frm)
                     Next
                 End If
@@ -212,11 +212,11 @@ Public Class ViewCsiFormsAndFields
                 AvailableDGV.DataSource = Nothing
 
                 'load the filtered list
-                Dim result2 As List(Of FieldDef) = Nothing
+                Dim collectionFields As List(Of FieldDef) = Nothing
 
                 ' Collections must be equal as written, case included. The field filter below
                 ' searches only this per-collection list.
-                result2 = (From f In StringsDB.Fields
+                collectionFields = (From f In StringsDB.Fields
                                  Order By f.Caption
                                  Where f.Collection = selectedCollection
                                  Select f).ToList()
@@ -228,18 +228,18 @@ Public Class ViewCsiFormsAndFields
                     ' Nothing and an empty grid.
                     Select Case filterBy
                         Case FilterByEnum.Caption
-                            result = (From f In result2
+                            result = (From f In collectionFields
                                                Where f.Caption.ToLower().Contains(filter.ToLower())
                                                Order By f.Caption Select f).ToList()
                         Case FilterByEnum.Name
-                            result = (From f In result2
+                            result = (From f In collectionFields
                                Where f.Name.ToLower().Contains(filter.ToLower())
                                Order By f.Name
                                Select f).ToList()
                     End Select
                 Else
-                    ' An empty filter keeps the caption order from result2.
-                    result = result2
+                    ' An empty filter keeps the caption order from collectionFields.
+                    result = collectionFields
                 End If
 
                 Dim listBindingSource As BindingList(Of FieldDef) = New BindingList(Of FieldDef)

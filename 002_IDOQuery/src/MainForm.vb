@@ -188,11 +188,11 @@ Public Class MainForm
             _config = IDOConnectionSettings.Config
 
             If String.IsNullOrEmpty(_runtimeUrl) Then
-                Dim tmp = Await SkyApiFunctions.GetDemoUserCredentials()
-                _runtimeUrl = tmp.ToString()
-                _username = tmp.Username
-                _password = tmp.Password
-                _config = tmp.Config
+                Dim demoCredentials = Await SkyApiFunctions.GetDemoUserCredentials()
+                _runtimeUrl = demoCredentials.ToString()
+                _username = demoCredentials.Username
+                _password = demoCredentials.Password
+                _config = demoCredentials.Config
             End If
 
             Using EditRuntimeUrl As New EditRuntimeUrl(_runtimeUrl, _username, _password, _config)
