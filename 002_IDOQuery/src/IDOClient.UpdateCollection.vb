@@ -451,7 +451,6 @@ Partial Public Class IDOClient
                                 ' Only the exact send pattern parses. Anything else throws here,
                                 ' is swallowed, and leaves the old value.
                                 Dim dtValue As System.DateTime = System.DateTime.ParseExact(propValue.ToString(), "yyyyMMdd HH:mm:ss.fff", System.Globalization.CultureInfo.InvariantCulture)
-                                Dim strValue As String = dtValue.ToString("yyyy-MM-dd HH:mm:ss.fff")
                                 changedRow(propName) = dtValue
                             Catch ex As Exception
                                 ' Not a valid date, don't change pre-existing value
@@ -459,30 +458,25 @@ Partial Public Class IDOClient
                             Exit Select
                         Case "Double"
                             ' Attempt to parse response value as Double.
-                            Dim strValue As String = Nothing
                             If IsNumeric(propValue) Then
                                 changedRow(propName) = CDbl(propValue)
-                                strValue = CDbl(propValue).ToString("0.00000")
                             Else
                                 ' Not a double, don't change pre-existing value
                             End If
                             Exit Select
                         Case "Int32"
                             ' Attempt to parse response value as Integer.
-                            Dim strValue As String = Nothing
                             If IsNumeric(propValue) Then
                                 changedRow(propName) = CInt(propValue)
-                                strValue = CInt(propValue).ToString()
                             Else
                                 ' Not an integer, don't change pre-existing value
                             End If
                             Exit Select
                         Case Else
-                            ' Columns of other types, Int32 among them, receive the text. A string
+                            ' Columns of other types receive the text. A string
                             ' the column type cannot take raises and stops the rest of the
                             ' read-back.
                             changedRow(propName) = propValue.ToString()
-                            Dim strValue As String = propValue.ToString()
                             Exit Select
                     End Select
                 End If
