@@ -33,7 +33,8 @@ Public Class ServiceJobTests
         Next
         Dim value As Func(Of String, Double) = Function(caption) CDbl(sheet.Cells(2, headers.IndexOf(caption) + 1).Value2)
         Assert.True(value("Std Dev") > 0 AndAlso value("Lead Time") > 1)
-        Assert.InRange(value("Safety Stock"), value("Std Dev") * Math.Sqrt(value("Lead Time")) * 1.64 - 0.05, value("Std Dev") * Math.Sqrt(value("Lead Time")) * 1.64 + 0.05)
+        Dim expected As Double = value("Std Dev") * Math.Sqrt(value("Lead Time")) * 1.64
+        Assert.InRange(value("Safety Stock"), expected - 0.05, expected + 0.05)
     End Sub
 
     <Fact>
