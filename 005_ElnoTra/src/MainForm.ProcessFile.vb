@@ -1231,8 +1231,9 @@ Partial Public Class MainForm
                                                             Dim cellText As String
                                                             Dim propName As String = ws.Cells.Item(0, iCol).Value.ToString
                                                             Dim dsCol As Integer = outputDs.Tables(0).Columns.IndexOf(propName)
-                                                            If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False Then lenIdx += 1
-                                                            If NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False AndAlso dsCol > -1 Then
+                                                            Dim sentColumn As Boolean = NullStr.ToLower.Contains(propName.ToLower) = False AndAlso ExcludeStr.ToLower.Contains(propName.ToLower) = False
+                                                            If sentColumn Then lenIdx += 1
+                                                            If sentColumn AndAlso dsCol > -1 Then
                                                                 cellText = ""
                                                                 If Not IsDBNull(ws.Cells.Item(sheetRow, iCol).Value) AndAlso Not (ws.Cells.Item(sheetRow, iCol).Value Is Nothing) Then
                                                                     If IsNumeric(ws.Cells.Item(sheetRow, iCol).Value) Then
