@@ -142,8 +142,7 @@ Partial Public Class IDOClient
 
     ''' <summary>
     ''' Copies one returned item into the row whose index equals its ItemNo. Items pointing past the
-    ''' last row and properties with no matching column are ignored. The table must have an _ItemId
-    ''' column, or writing the ID throws.
+    ''' last row or at a deleted row, and properties with no matching column, are ignored.
     ''' </summary>
     Private Sub RetrieveUpdateResponseItem(ByRef ds As DataSet, ByVal idoName As String, ByVal updatedItem As UpdateCollectionResponseDataItem)
 
@@ -161,10 +160,10 @@ Partial Public Class IDOClient
             ' ItemNo must be integer text; CInt throws otherwise.
             i = CInt(updatedItem.ItemNo)
 
-            If table.Rows.Count > i Then
+            If table.Rows.Count > i AndAlso table.Rows(i).RowState <> DataRowState.Deleted Then
 
                 'set ItemId value
-                table.Rows(i)("_ItemId") = updatedItem.ID
+                If table.Columns.Contains("_ItemId") Then table.Rows(i)("_ItemId") = updatedItem.ID
 
                 'loop through properties and add value
                 For Each itemProperty In updatedItem.Properties
@@ -467,10 +466,9 @@ Partial Public Class IDOClient
 
     ''' <summary>
     ''' Sends every Added, Modified and Deleted row of the table to the IDO named by TableName in
-    ''' one request, then writes the returned IDs and values back. Order matters: AcceptChanges runs
-    ''' before the request is sent, removing deleted rows and marking all rows Unchanged, and runs
-    ''' again after the returned values are written so those writes are not later sent as changes.
-    ''' An exception from the service therefore leaves the table without pending changes.
+    ''' one request, then writes the returned IDs and values back. AcceptChanges runs only after the
+    ''' returned values are written, so those writes are not later sent as changes, and an exception
+    ''' from the service leaves the table's pending changes in place.
     ''' </summary>
     Public Sub Save(ByRef updateDataTable As DataTable)
 
@@ -640,9 +638,6 @@ Partial Public Class IDOClient
 
             Next
 
-            'Complete any existing transactions on the table or database
-            updateDataTable.AcceptChanges()
-
             'send Request and retrieve Response
             serializer = New XmlSerializer(GetType(UpdateCollectionRequest))
             Using tempMemoryStream As System.IO.MemoryStream = New System.IO.MemoryStream()
@@ -670,20 +665,19 @@ Partial Public Class IDOClient
             End If
 
             ' update ItemIds and values in sourceDataTable using ItemList
-            If updateResponse.ResponseHeader.ResponseData.UpdateCollection.ItemList.Items.Count = updateDataTable.Rows.Count Then
-                ' Reached only when the response lists exactly as many items as the table now has
-                ' rows, counted after deleted rows were removed; otherwise no IDs or values are
-                ' copied back.
+            If updateResponse.ResponseHeader.ResponseData.UpdateCollection.ItemList.Items.Count = request.RequestHeader.RequestData.UpdateCollection.ItemList.Items.Count Then
+                ' Reached only when the response lists exactly as many items as were sent;
+                ' otherwise no IDs or values are copied back.
                 For Each responseItem In updateResponse.ResponseHeader.ResponseData.UpdateCollection.ItemList.Items
 
                     'set index from ItemNo
                     i = CInt(responseItem.ItemNo)
 
-                    ' An ItemNo past the last row is ignored.
-                    If updateDataTable.Rows.Count > i Then
+                    ' An ItemNo past the last row, or of a deleted row, is ignored.
+                    If updateDataTable.Rows.Count > i AndAlso updateDataTable.Rows(i).RowState <> DataRowState.Deleted Then
 
                         'set ItemId value
-                        updateDataTable.Rows(i)("_ItemId") = responseItem.ID
+                        If updateDataTable.Columns.Contains("_ItemId") Then updateDataTable.Rows(i)("_ItemId") = responseItem.ID
 
                         'loop through properties and add value
                         For Each responseProperty In responseItem.Properties

@@ -125,11 +125,11 @@ Partial Public Class IDOClient : Implements IDisposable
         Public Property UseKeys As String = ""
 
         ''' <summary>
-        ''' This is a nested UpdateCollection inside an Item. Building an Item allocates one empty
-        ''' nested collection, and the recursion stops there because its Items list starts empty.
+        ''' These are the nested UpdateCollections inside an Item, one per child collection. Building
+        ''' an Item allocates an empty list, so the recursion stops there.
         ''' </summary>
         <XmlElement(ElementName:="UpdateCollection")> _
-        Public Property NestedUpdate As New UpdateCollectionResponseDataUpdateCollection
+        Public Property NestedUpdate As New List(Of UpdateCollectionResponseDataUpdateCollection)
 
     End Class
 

@@ -777,7 +777,7 @@ Partial Public Class IDOClient
                             nestedUpdate.ItemList.Items.Add(nestedUpdateItem)
                         Next
 
-                        updateItem.NestedUpdate = nestedUpdate
+                        updateItem.NestedUpdate.Add(nestedUpdate)
 
                     End If
                 Next
@@ -815,11 +815,11 @@ Partial Public Class IDOClient
             'first loop through top-level response items, finding nested updates
             For Each parentItem In response.ResponseHeader.ResponseData.UpdateCollection.ItemList.Items
                 ' Nested child items of each parent are applied before the parent item itself.
-                If parentItem.NestedUpdate IsNot Nothing Then
-                    For Each nestedItem In parentItem.NestedUpdate.ItemList.Items
-                        RetrieveUpdateResponseItem(updateDataSet, response.ResponseHeader.ResponseData.UpdateCollection.Name, nestedItem)
+                For Each nestedCollection As UpdateCollectionResponseDataUpdateCollection In parentItem.NestedUpdate
+                    For Each nestedItem In nestedCollection.ItemList.Items
+                        RetrieveUpdateResponseItem(updateDataSet, nestedCollection.Name, nestedItem)
                     Next
-                End If
+                Next
 
                 RetrieveUpdateResponseItem(updateDataSet, response.ResponseHeader.ResponseData.UpdateCollection.Name, parentItem)
             Next

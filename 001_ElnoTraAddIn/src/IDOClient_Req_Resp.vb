@@ -195,11 +195,11 @@ Partial Public Class IDOClient
         <XmlAttribute(AttributeName:="UseKeys")>
         Public Property UseKeys As String
         ''' <summary>
-        ''' This makes the structure recursive. An item can carry its own UpdateCollection, which
-        ''' holds linked child records under the parent row.
+        ''' This makes the structure recursive. An item can carry its own UpdateCollections, one per
+        ''' child relation, which hold linked child records under the parent row.
         ''' </summary>
         <XmlElement(ElementName:="UpdateCollection")>
-        Public Property NestedUpdate As UpdateCollectionRequestDataUpdateCollection
+        Public Property NestedUpdate As New List(Of UpdateCollectionRequestDataUpdateCollection)
     End Class
 
     <XmlRoot(ElementName:="Items")>

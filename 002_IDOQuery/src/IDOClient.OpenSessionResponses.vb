@@ -198,11 +198,11 @@ Partial Public Class IDOClient
             <XmlAttribute(AttributeName:="UseKeys")>
             Public Property UseKeys As String = ""
             ''' <summary>
-            ''' Same type as the enclosing collection, so updates can nest to any depth. It is never
-            ''' Nothing, even when no nested UpdateCollection is present.
+            ''' One entry per nested UpdateCollection, of the same type as the enclosing collection,
+            ''' so updates can nest to any depth. The list is empty, not Nothing, when none appear.
             ''' </summary>
             <XmlElement(ElementName:="UpdateCollection")>
-            Public Property NestedUpdate As New UpdateCollectionResponseDataUpdateCollection
+            Public Property NestedUpdate As New List(Of UpdateCollectionResponseDataUpdateCollection)
         End Class
 
         <XmlRoot(ElementName:="Items")>

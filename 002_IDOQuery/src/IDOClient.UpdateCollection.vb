@@ -247,7 +247,7 @@ Partial Public Class IDOClient
                         nestedUpdateCollection.ItemList.Items.Add(nestedItem)
                     Next
 
-                    requestItem.NestedUpdate = nestedUpdateCollection
+                    requestItem.NestedUpdate.Add(nestedUpdateCollection)
                 Next
                 updateRequest.RequestHeader.RequestData.UpdateCollection.ItemList.Items.Add(requestItem)
             Next
@@ -483,15 +483,15 @@ Partial Public Class IDOClient
             Next
 
             ' recursion for child items
-            If item.NestedUpdate IsNot Nothing Then
+            For Each nestedUpdate As Models.UpdateCollectionResponseDataUpdateCollection In item.NestedUpdate
                 ' Nested items are applied only when the response echoes a non-blank CollectionID.
                 ' The request sets it to the child table name.
-                If item.NestedUpdate.CollectionID IsNot Nothing AndAlso Not item.NestedUpdate.CollectionID.Trim() = "" Then
-                    For Each childItem In item.NestedUpdate.ItemList.Items
-                        Me.RetrieveUpdateResponseItem(updateDataSet, item.NestedUpdate.Name, childItem)
+                If nestedUpdate.CollectionID IsNot Nothing AndAlso Not nestedUpdate.CollectionID.Trim() = "" Then
+                    For Each childItem In nestedUpdate.ItemList.Items
+                        Me.RetrieveUpdateResponseItem(updateDataSet, nestedUpdate.Name, childItem)
                     Next
                 End If
-            End If
+            Next
         Catch ex As Exception
             Throw ex
         End Try

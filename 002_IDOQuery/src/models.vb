@@ -102,12 +102,12 @@ Partial Public Class IDOClient
             <XmlAttribute(AttributeName:="UseKeys")> _
             Public Property UseKeys() As String
             ''' <summary>
-            ''' This property makes the update recursive: an Item can hold an UpdateCollection,
-            ''' whose Items hold further Items. When it is Nothing, XmlSerializer leaves the
-            ''' element out, so a flat update carries no empty UpdateCollection.
+            ''' This property makes the update recursive: an Item can hold an UpdateCollection
+            ''' per child relation, whose Items hold further Items. When the list is empty,
+            ''' XmlSerializer writes no element, so a flat update carries no empty UpdateCollection.
             ''' </summary>
             <XmlElement(ElementName:="UpdateCollection")> _
-            Public Property NestedUpdate() As UpdateCollectionRequestDataUpdateCollection
+            Public Property NestedUpdate() As New List(Of UpdateCollectionRequestDataUpdateCollection)
 
         End Class
 

@@ -711,7 +711,7 @@ Partial Public Class IDOClient
                             Next
 
                             'Finalize the parent with the child update
-                            parent.NestedUpdate = nupdate
+                            parent.NestedUpdate.Add(nupdate)
                         End If
                     Next
 

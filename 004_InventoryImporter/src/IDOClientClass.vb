@@ -73,8 +73,8 @@ Partial Public Class IDOClient : Implements IDisposable
     End Class
 
     ''' <summary>
-    ''' An Item can carry its own UpdateCollection, so one request can nest child collections to any
-    ''' depth. A null NestedUpdate leaves the element out.
+    ''' An Item can carry its own UpdateCollections, one per child relation, so one request can nest
+    ''' child collections to any depth. An empty NestedUpdate list leaves the element out.
     ''' </summary>
     <XmlRoot(ElementName:="Item")>
     Public Class UpdateCollectionRequestDataItem
@@ -95,7 +95,7 @@ Partial Public Class IDOClient : Implements IDisposable
 
         '' NESTED COLLECTION
         <XmlElement(ElementName:="UpdateCollection")>
-        Public Property NestedUpdate As UpdateCollectionRequestDataUpdateCollection
+        Public Property NestedUpdate As New List(Of UpdateCollectionRequestDataUpdateCollection)
 
     End Class
 

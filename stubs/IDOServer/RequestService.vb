@@ -108,7 +108,7 @@ Module RequestService
             If row IsNot Nothing Then
                 echo.Add(values.Keys.Where(Function(k) row.Table.Columns.Contains(k)).Select(Function(k) New XElement("Property", New XAttribute("Name", k), New XAttribute("Modified", "N"), Format(row(k)))))
             End If
-            If item.Element("UpdateCollection") IsNot Nothing Then echo.Add(UpdateCollection(item.Element("UpdateCollection"), row))
+            echo.Add(item.Elements("UpdateCollection").Select(Function(nested) UpdateCollection(nested, row)).ToList())
             items.Add(echo)
         Next
         Return New XElement("UpdateCollection", New XAttribute("Name", If(name, "")), New XElement("CollectionID", If(CStr(uc.Element("CollectionID")), "")), items)

@@ -127,4 +127,57 @@ Public Class ServiceJobTests
         End Try
     End Sub
 
+    <Fact>
+    Public Sub IdoClientSaveWritesBackWhatWasSavedAndKeepsTheEditsWhenTheServiceFails()
+        Using server As New IdoServer(), client As New IDOClient(server.Url, "demo", "demo123", "DEMO")
+            Dim items As Data.DataTable = client.Load("SLItems", "Item,Description,MatlType", "", "Item", 0)
+            items.TableName = "SLItems"
+            ' A deleted row stands before the new one, and the other rows are unchanged.
+            items.Rows(0).Delete()
+            Dim added As Data.DataRow = items.NewRow()
+            added("Item") = "A-950"
+            added("Description") = "Saved item"
+            added("MatlType") = "M"
+            items.Rows.Add(added)
+            client.Save(items)
+            Assert.Equal(client.GetScalar("SLItems", "RowPointer", "Item = 'A-950'", ""), added("_ItemId").ToString())
+            Assert.Equal(Data.DataRowState.Unchanged, added.RowState)
+
+            ' Only inserted rows, in a table without an _ItemId column.
+            Dim fresh As New Data.DataTable("SLItems")
+            fresh.Columns.Add("Item")
+            fresh.Columns.Add("MatlType")
+            fresh.Rows.Add("A-951", "M")
+            client.Save(fresh)
+            Assert.Equal("A-951", client.GetScalar("SLItems", "Item", "Item = 'A-951'", ""))
+
+            added("Description") = "Edited"
+            items.TableName = "SLNoSuchIdo"
+            Assert.ThrowsAny(Of Exception)(Sub() client.Save(items))
+            Assert.Equal(Data.DataRowState.Modified, added.RowState)
+        End Using
+    End Sub
+
+    <Fact>
+    Public Sub IdoClientSaveSendsTheChildRowsOfEveryRelation()
+        Using server As New IdoServer(), client As New IDOClient(server.Url, "demo", "demo123", "DEMO")
+            Dim data As New Data.DataSet("SLItems")
+            For Each ido As String In {"SLItems", "SLItemwhses", "SLPoitems"}
+                Dim table As Data.DataTable = client.Load(ido, "Item,RecordDate" & If(ido = "SLItems", "", ",QtyOrdered"), "Item = 'A-100'", "", 0)
+                table.TableName = ido
+                data.Tables.Add(table)
+            Next
+            data.Relations.Add("Whses", data.Tables("SLItems").Columns("Item"), data.Tables("SLItemwhses").Columns("Item"))
+            data.Relations.Add("PoItems", data.Tables("SLItems").Columns("Item"), data.Tables("SLPoitems").Columns("Item"))
+            data.Tables("SLItemwhses").Rows(0)("QtyOrdered") = 41
+            data.Tables("SLPoitems").Rows(0)("QtyOrdered") = 42
+            Dim loaded As Date = CDate(data.Tables("SLPoitems").Rows(0)("RecordDate"))
+            client.Save(data)
+            ' The server's refreshed values land in the child rows.
+            Assert.True(CDate(data.Tables("SLPoitems").Rows(0)("RecordDate")) > loaded)
+            Assert.Equal("41", client.GetScalar("SLItemwhses", "QtyOrdered", "RowPointer = '" & data.Tables("SLItemwhses").Rows(0)("_ItemId").ToString() & "'", ""))
+            Assert.Equal("42", client.GetScalar("SLPoitems", "QtyOrdered", "RowPointer = '" & data.Tables("SLPoitems").Rows(0)("_ItemId").ToString() & "'", ""))
+        End Using
+    End Sub
+
 End Class

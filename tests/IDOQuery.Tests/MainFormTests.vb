@@ -158,6 +158,28 @@ Public Class MainFormTests
     End Sub
 
     <Fact>
+    Public Sub SaveDataSetSendsTheChildRowsOfEveryRelation()
+        Dim client As New IDOClient(New ServiceModel.BasicHttpBinding(), New ServiceModel.EndpointAddress(_server.Url))
+        Dim token = client.CreateSessionToken("demo", "demo123", "DEMO")
+        Dim data As New DataSet("SLItems")
+        ' Each child is updated by its keys.
+        For Each ido In {({"SLItems", "Item"}), ({"SLItemwhses", "Item,Whse,QtyOrdered"}), ({"SLPoitems", "PoNum,PoLine,Item,QtyOrdered"})}
+            Dim table = client.LoadDataSet(token, ido(0), ido(1), "Item = 'A-100'", "", "", 0).Tables(0)
+            table.DataSet.Tables.Remove(table)
+            table.TableName = ido(0)
+            data.Tables.Add(table)
+        Next
+        data.Relations.Add("Whses", data.Tables("SLItems").Columns("Item"), data.Tables("SLItemwhses").Columns("Item"))
+        data.Relations.Add("PoItems", data.Tables("SLItems").Columns("Item"), data.Tables("SLPoitems").Columns("Item"))
+        data.Tables("SLItemwhses").Rows(0)("QtyOrdered") = 61
+        data.Tables("SLPoitems").Rows(0)("QtyOrdered") = 62
+        client.SaveDataSet(token, data, True, String.Empty, String.Empty, String.Empty)
+        For Each saved In {({"SLItemwhses", "61"}), ({"SLPoitems", "62"})}
+            Assert.Equal(1, client.LoadDataSet(token, saved(0), "Item", "QtyOrdered = " & saved(1), "", "", 0).Tables(0).Rows.Count)
+        Next
+    End Sub
+
+    <Fact>
     Public Sub DiscardIdoCacheAndAboutAnswer()
         SaveConnection("demo123")
         Dim about As String = Nothing
